@@ -1,0 +1,45 @@
+''' <summary>
+''' Offers four delivery choices; the caller tells them apart only by the returned DialogResult.
+''' </summary>
+Public Class Dialog5
+
+    Private Sub Dialog5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Rebuilt on every load, so the address shown is whatever Form_Main.TextBox2 holds when
+        ' the dialog opens.
+        Label1.Text = "Für die Erstellung eines DMS / BrowserTV Packages, stehen Ihnen folgende Möglichkeiten zur Verfügung:" + vbCrLf + vbCrLf + _
+                        "DMS/BrowserTV Package:  Direkt laden (IP-Adresse: " + Form_Main.TextBox2.Text + ")" + vbCrLf + _
+                        "DMS/BrowserTV Package:  Direkt laden (IP-Adresse: " + Form_Main.TextBox2.Text + ") und lokal ablegen" + vbCrLf + _
+                        "DMS/BrowserTV Package:  Für den manuellen Upload erzeugen und lokal ablegen" + vbCrLf + _
+                        "DMS/BrowserTV:  Einzelne Channellist für individuelles Package (Tools -> DMS Packer) erzeugen"
+    End Sub
+
+    ''' <summary>
+    ''' OK means save the package locally for manual upload.
+    ''' </summary>
+    Private Sub Create_Click(sender As Object, e As EventArgs) Handles Create.Click
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+
+    Private Sub Create_and_Load_Click(sender As Object, e As EventArgs) Handles Create_and_Load.Click
+        ' Cancel means load directly and also save locally.
+        DialogResult = Windows.Forms.DialogResult.Cancel
+        Close()
+    End Sub
+
+    Private Sub Load_Click(sender As Object, e As EventArgs) Handles Load.Click
+        ' Abort means load directly only.
+        DialogResult = Windows.Forms.DialogResult.Abort
+        Close()
+    End Sub
+
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+        ' Retry means create a single channel file.
+        DialogResult = Windows.Forms.DialogResult.Retry
+        Close()
+    End Sub
+
+    Private Sub Label1_Click(sender As System.Object, e As System.EventArgs) Handles Label1.Click
+
+    End Sub
+End Class
