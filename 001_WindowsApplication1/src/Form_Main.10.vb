@@ -422,7 +422,7 @@ Partial Public Class Form_Main
     ''' Moves the selected channel up one row and marks the list as changed. Column 0 holds the
     ''' channel number as a 1-based row position, so every row is renumbered after the move.
     ''' </summary>
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         AskForSaveChanges = True
         lvItem_Up(ListView3)
         For irow As Integer = 0 To ListView3.Items.Count - 1
@@ -505,7 +505,7 @@ Partial Public Class Form_Main
     ''' Moves the selected channel down one row and marks the list as changed. Every row is then
     ''' renumbered, as in the move-up handler.
     ''' </summary>
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         AskForSaveChanges = True
         lvItem_Down(ListView3)
         For irow As Integer = 0 To ListView3.Items.Count - 1

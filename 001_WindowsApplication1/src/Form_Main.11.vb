@@ -16,7 +16,7 @@ Partial Public Class Form_Main
 #Region "Outputliste"
 
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         'Gelöschte Sender kommen wieder in die Programmliste
         AskForSaveChanges = True
 
@@ -114,7 +114,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub ÖffneTransponderlisteAusDateiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ÖffneTransponderlisteAusDateiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ÖffneTransponderlisteAusDateiToolStripMenuItem.Click
         OpenFile(sender, e)
         ' Recent files shift down one slot and the newest goes to slot 1; whatever was in slot 4
         ' is dropped.
@@ -154,7 +154,7 @@ Partial Public Class Form_Main
     End Sub
 
 
-    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
 
         Try
             ' With fewer than four dot-separated parts, index 3 throws and the Catch skips the
@@ -271,7 +271,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
 
         AskForSaveChanges = True
         Dim a As Integer
@@ -322,13 +322,13 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub NeueSortierungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NeueSortierungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NeueSortierungToolStripMenuItem.Click
         AllListClear()
     End Sub
 
 #End Region
 
-    Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BeendenToolStripMenuItem.Click
         Me.Close()
     End Sub
 

@@ -604,7 +604,7 @@ Partial Public Class Form_Main
     ''' <summary>
     ''' Chooses between the two XSPF exports from the stream settings in columns 18 to 21.
     ''' </summary>
-    Private Sub Button20_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button20_Click(sender As System.Object, e As System.EventArgs) Handles Button20.Click
 
         '
         ' Check if Testmode is enabled

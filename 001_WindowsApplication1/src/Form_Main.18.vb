@@ -233,13 +233,13 @@ Partial Public Class Form_Main
     End Sub
     'PlaylistFormat XSPF END
 
-    Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs) Handles TextBox5.TextChanged
         ' Saved on every keystroke, so partial IDs are persisted while typing.
         My.Settings.ONET_ID = TextBox5.Text 'saving new Device ID
         My.Settings.Save() ' Saving new Device ID  
     End Sub
 
-    Private Sub TextBox6_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox6_TextChanged(sender As Object, e As EventArgs) Handles TextBox6.TextChanged
         ' An empty search hides the results list instead of listing everything.
         If TextBox6.Text = "" Then
             ListView2.Visible = False
@@ -262,7 +262,7 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    Private Sub ListView2_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView2_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseDoubleClick
         ' Set before any match is searched, so a double click that matches nothing still flags
         ' unsaved changes.
         AskForSaveChanges = True
@@ -290,7 +290,7 @@ Partial Public Class Form_Main
         Refresh_Status_Bar()
     End Sub
 
-    Private Sub ListView2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub ListView2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView2.MouseDown
         Try
             ' Multi-select is off while the menu is built and is turned back on at the end. An
             ' exception skips that reset, because the Catch is empty.

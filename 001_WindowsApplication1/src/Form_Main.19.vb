@@ -8,7 +8,7 @@ Partial Public Class Form_Main
     ''' used: 1 "Ja" flag, 2 source, 3 frequency, 4 mode code, 5 delivery system, 6 symbol rate, 7
     ''' main PID, 8-11 and 15 extra PIDs, 12 PLP.
     ''' </summary>
-    Private Sub ListView2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListView2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView2.SelectedIndexChanged
         LastListFocus = "L2"
         Dim bandwidth As String
         Dim _strg As String = ""
@@ -490,7 +490,7 @@ Partial Public Class Form_Main
     ''' Checked means older firmware: BetaMode goes off and Label15 is shown. Unchecked reverses
     ''' both.
     ''' </summary>
-    Private Sub KompatibilitätFürFirmwareKleinerAls1017ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub KompatibilitätFürFirmwareKleinerAls1017ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KompatibilitätFürFirmwareKleinerAls1017ToolStripMenuItem.Click
         If KompatibilitätFürFirmwareKleinerAls1017ToolStripMenuItem.Checked = True Then
             BetaMode = False
             Label15.Visible = True
@@ -506,7 +506,7 @@ Partial Public Class Form_Main
     ''' CheckBox3 and CheckBox4 exclude each other by disabling the partner while checked. CheckBox5
     ''' and CheckBox6 work the same way.
     ''' </summary>
-    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox3.CheckedChanged
         If CheckBox3.Checked = True Then
             CheckBox4.Enabled = False
         Else : CheckBox4.Enabled = True
@@ -523,7 +523,7 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox4.CheckedChanged
         If CheckBox4.Checked = True Then
             CheckBox3.Enabled = False
         Else : CheckBox3.Enabled = True
@@ -536,7 +536,7 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    Private Sub CheckBox5_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox5_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox5.CheckedChanged
         If CheckBox5.Checked = True Then
             CheckBox6.Enabled = False
         Else : CheckBox6.Enabled = True
@@ -549,7 +549,7 @@ Partial Public Class Form_Main
         End If
     End Sub
 
-    Private Sub CheckBox6_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox6_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox6.CheckedChanged
         If CheckBox6.Checked = True Then
             CheckBox5.Enabled = False
         Else : CheckBox5.Enabled = True
@@ -566,7 +566,7 @@ Partial Public Class Form_Main
     ''' The dialog result is read once: Cancel opens Form3, OK opens Form6, and any other result
     ''' opens nothing.
     ''' </summary>
-    Private Sub Button21_Click(sender As Object, e As EventArgs)
+    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
 
         Dim result As DialogResult
         result = My.Forms.CreatePackage.ShowDialog

@@ -22,7 +22,7 @@ Partial Public Class Form_Main
     ''' disables its case. Column 17 is read without exception handling, so every selected row must
     ''' have at least 18 subitems.
     ''' </summary>
-    Private Sub ContextMenuStrip2_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub ContextMenuStrip2_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip2.ItemClicked
         Dim FTAAnswer As Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
         ContextMenuStrip2.Close()
         ' The change flag is set even when the click ends up changing no row.
@@ -116,13 +116,13 @@ Partial Public Class Form_Main
     ''' These three only refresh when ListView1 last had focus. A change made while ListView2 or
     ''' ListView3 had focus is not re-applied.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If LastListFocus = "L1" Then ListView1_SelectedIndexChanged(sender, e)
     End Sub
-    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
         If LastListFocus = "L1" Then ListView1_SelectedIndexChanged(sender, e)
     End Sub
-    Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
         If LastListFocus = "L1" Then ListView1_SelectedIndexChanged(sender, e)
     End Sub
 
@@ -133,7 +133,7 @@ Partial Public Class Form_Main
     ''' sit in separate Try blocks that swallow every exception, so a failure in one never stops the
     ''' other.
     ''' </summary>
-    Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
 
         AskForSaveChanges = True
 
@@ -230,7 +230,7 @@ Partial Public Class Form_Main
     ''' <summary>
     ''' Same group-copy rule as TextBox7, writing TextBox8 into column 20. There is no range check.
     ''' </summary>
-    Private Sub TextBox8_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox8_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox8.TextChanged
         AskForSaveChanges = True
 
         Try
@@ -256,7 +256,7 @@ Partial Public Class Form_Main
     ''' <summary>
     ''' Same group-copy rule, writing TextBox9 into column 21.
     ''' </summary>
-    Private Sub TextBox9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox9.TextChanged
         AskForSaveChanges = True
 
         Try
@@ -283,7 +283,7 @@ Partial Public Class Form_Main
     ''' <summary>
     ''' Same group-copy rule, writing the ComboBox3 choice into column 18.
     ''' </summary>
-    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         AskForSaveChanges = True
         Try
 
@@ -316,7 +316,7 @@ Partial Public Class Form_Main
     ''' <summary>
     ''' Hiding the advanced controls leaves columns 18 to 21 of every row as they are.
     ''' </summary>
-    Private Sub AdvancedModeForMultiCastsetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AdvancedModeForMultiCastsetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvancedModeForMultiCastsetupToolStripMenuItem.Click
         If AdvancedModeForMultiCastsetupToolStripMenuItem.Checked = True Then
             ComboBox3.Visible = True
             TextBox7.Visible = True

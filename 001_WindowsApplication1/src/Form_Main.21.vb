@@ -38,7 +38,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub TestModeCI3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TestModeCI3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestmodeCI3.CheckedChanged
 
         If LastListFocus = "L1" Then
             Call ListView1_SelectedIndexChanged(sender, e)
@@ -52,7 +52,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub TestModeCI4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TestModeCI4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestmodeCI4.CheckedChanged
 
         If LastListFocus = "L1" Then
             Call ListView1_SelectedIndexChanged(sender, e)

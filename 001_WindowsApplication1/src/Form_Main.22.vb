@@ -346,11 +346,11 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub LastTransponderlistUpdateToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LastTransponderlistUpdateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LastTransponderlistUpdateToolStripMenuItem.Click
         Form9.ShowDialog()
     End Sub
 
-    Private Sub VLCProgramToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub VLCProgramToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VLCProgramToolStripMenuItem.Click
         SelectVLC()
     End Sub
 
@@ -358,7 +358,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         Try
             Label2.Visible = True
@@ -533,7 +533,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub ContextMenuStrip3_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub ContextMenuStrip3_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip3.ItemClicked
         ' The indexes match the text layout built when the menu item was added: 0 is the IP, 20 is
         ' the DeviceID.
         Dim s = e.ClickedItem.ToString.Split(" ")
@@ -541,7 +541,7 @@ Partial Public Class Form_Main
         TextBox5.Text = s(20)
     End Sub
 
-    Private Sub ContextMenuStrip3_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ContextMenuStrip3_Opening(sender As Object, e As CancelEventArgs) Handles ContextMenuStrip3.Opening
         ' Label2 is shown while the search runs and hidden once the result menu opens.
         Me.Label2.Visible = False
     End Sub
@@ -550,7 +550,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub Button25_Click(sender As Object, e As EventArgs)
+    Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
 
 
         Try
@@ -644,7 +644,7 @@ Partial Public Class Form_Main
 
 
 
-    Private Sub RadioButton4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton4_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton4.CheckedChanged
 
         ' ListView1's selection handler runs again only when ListView1 last had focus, so its
         ' display updates to the new option.
@@ -654,7 +654,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub RadioButton5_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton5_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton5.CheckedChanged
 
         If LastListFocus = "L1" Then
             ListView1_SelectedIndexChanged(sender, e)
@@ -663,7 +663,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub OctopusNETMaxS8KonfigurationToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OctopusNETMaxS8KonfigurationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OctopusNETMaxS8KonfigurationToolStripMenuItem.Click
         Form11.ShowDialog()
     End Sub
 End Class

@@ -21,7 +21,7 @@ Partial Public Class Form_Main
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button26.Click
         ' Typ is the last number of the auto address 239.<TextBox5>.2.<Typ>.
         Dim Typ As Integer = 1
         Dim tog As Boolean = False

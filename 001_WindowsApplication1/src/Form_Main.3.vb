@@ -397,7 +397,7 @@ skipa1:
         TextBox6.Text = TextBox6.Text.Remove(TextBox6.Text.Length - 1, 1)
     End Sub
 
-    Private Sub ListView1_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub ListView1_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView1.ColumnClick
         ' Determine whether the column is the same as the last column clicked.
         If e.Column = cmpFileListViewComparer.SortColumn Then
             ' Reverse the current sort direction for this column.

@@ -39,7 +39,7 @@ Partial Public Class Form_Main
         cmpFileListViewComparer = New ListViewComparer(ListView1)
     End Sub
 
-    Private Sub ListView1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDoubleClick
         ' This is set before anything is added, so even a double-click that adds nothing triggers
         ' the save prompt.
         AskForSaveChanges = True
@@ -283,7 +283,7 @@ Partial Public Class Form_Main
     End Sub
 
     'Kontextmenü generieren
-    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDown
 
 
         Try

@@ -19,7 +19,7 @@ Partial Public Class Form_Main
     ''' bandwidth code, 5 the msys, 6 the symbol rate, 7 the first pid, 8 to 11 and 15 further pids,
     ''' and 12 the plp.
     ''' </summary>
-    Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         Dim txtTunerOptions As String = "", audiopid As String
         LastListFocus = "L1"
         ' Tuner options apply only while Label21 is visible. Otherwise the address carries no fe
@@ -213,7 +213,7 @@ Partial Public Class Form_Main
     ''' Launches the configured player with the address in TextBox1. Nothing is launched while no
     ''' player path is stored.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Dim vlcProcess As New Process
         ' The launch sits only in the Else branch, so an empty path never starts a process under

@@ -13,7 +13,7 @@ Partial Public Class Form_Main
 
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
         ' A visible Label21 means test mode, and export is refused. Messages appear only for
         ' "Deutsch" or "English"; with any other language setting the method exits silently.

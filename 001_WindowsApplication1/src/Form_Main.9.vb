@@ -548,7 +548,7 @@ Partial Public Class Form_Main
 
     '#################################################################################### HIDDEN
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Show()
     End Sub
 

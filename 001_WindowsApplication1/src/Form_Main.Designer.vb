@@ -2250,4 +2250,19 @@ Partial Class Form_Main
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents Button25 As System.Windows.Forms.Button
+    Friend WithEvents AdvancedModeForMultiCastsetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LastTransponderlistUpdateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripStatusLabel2, ToolStripStatusLabel4, ToolStripStatusLabel6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ColumnHeader6, ColumnHeader7, ColumnHeader8, ColumnHeader9, ColumnHeader10, ColumnHeader17, ColumnHeader18, ColumnHeader19, ColumnHeader20, ColumnHeader21, ColumnHeader22, ColumnHeader23, ColumnHeader24, ColumnHeader25, ColumnHeader26, ColumnHeader27, ColumnHeader28, ColumnHeader29, ColumnHeader31, ColumnHeader32, ColumnHeader33, ColumnHeader34, ColumnHeader35, ColumnHeader36, ColumnHeader37, ColumnHeader38, ColumnHeader39, ColumnHeader40, ColumnHeader41, ColumnHeader42, ColumnHeader43, ColumnHeader44, ColumnHeader45, ColumnHeader47, ColumnHeader48, ColumnHeader49, ColumnHeader50, ColumnHeader51, ColumnHeader52, ColumnHeader53, ColumnHeader54, ColumnHeader55, ColumnHeader56, ColumnHeader57, ColumnHeader58, ColumnHeader59, ColumnHeader60, ColumnHeader61, ColumnHeader66, ColumnHeader67, ColumnHeader68, ColumnHeader69, ColumnHeader70, ColumnHeader71, ColumnHeader72, ColumnHeader73, ColumnHeader74, ColumnHeader75, ColumnHeader76, ColumnHeader77 As System.Windows.Forms.ColumnHeader
+    Private DoNothing As Boolean
 End Class

@@ -181,16 +181,16 @@ Partial Public Class Form_Main
 
     Private Sub CheckTPUpdate()
         Dim strChr As String = vbNewLine
-        If Not Global.Update.Download.InternetConnectionCheck("203.0.113.10") Then
+        If Not Global.Update.Download.InternetConnectionCheck(My.Settings.UpdateServerPing) Then
             MessageBox.Show("Der Updateserver antwortet nicht oder es besteht keine aktive Internetverbindung, bitte überprüfen Sie Ihre Internetverbindung um Updates zu erhalten !" & strChr & strChr & "Ebenso wird zur Nutzung dieses Programmes eine aktive Internetverbindung benötigt ! ", "Updateserver Antwortet nicht...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
         Dim file As String
         Dim server As String
         If DebugModeTPListsUpdate Then
-            server = Global.Update.Download.CheckServer("http://download.example/download/tools/onetcast/latestTPUpdateServer.debug")
+            server = Global.Update.Download.CheckServer("http://" & My.Settings.UpdateServer & "/download/tools/onetcast/latestTPUpdateServer.debug")
         Else
-            server = Global.Update.Download.CheckServer("http://download.example/download/tools/onetcast/latestTPUpdateServer.txt")
+            server = Global.Update.Download.CheckServer("http://" & My.Settings.UpdateServer & "/download/tools/onetcast/latestTPUpdateServer.txt")
         End If
 
         Dim sr As New StreamReader(Application.StartupPath & "\TPLists\latestTPUpdate.txt")
@@ -202,7 +202,7 @@ Partial Public Class Form_Main
             If MessageBox.Show("Neue Transponderlisten stehen zum Download bereit" & strChr & strChr & "Möchten Sie diese jetzt herunterladen ?", "Neue Transponderlisten verfügbar...", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Try
                     If IO.File.Exists(Application.StartupPath & "\TPLists\filelist.txt") Then IO.File.Delete(Application.StartupPath & "\TPLists\filelist.txt")
-                    Global.Update.Download.DownloadFile("http://download.example/download/tools/onetcast/" & server & "/filelist.txt", Application.StartupPath & "\TPLists", "", True, False)
+                    Global.Update.Download.DownloadFile("http://" & My.Settings.UpdateServer & "/download/tools/onetcast/" & server & "/filelist.txt", Application.StartupPath & "\TPLists", "", True, False)
 
                 Catch ex As Exception
                     MessageBox.Show("Beim herunterladen des Updates ist ein Fehler aufgetreten !" & strChr & strChr & "Bitte kontaktieren Sie den Author dieser Software !", "Download abgebrochen...", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -214,7 +214,7 @@ Partial Public Class Form_Main
                     Do Until DLCList.Peek < 0
                         file = DLCList.ReadLine
                         If IO.File.Exists(Application.StartupPath & "\TPLists\" & file) Then IO.File.Delete(Application.StartupPath & "\TPLists\" & file)
-                        Global.Update.Download.DownloadFile("http://download.example/download/tools/onetcast/" & server & "/" & file, Application.StartupPath & "\TPLists\", "Download von: download.example/download... " & vbNewLine & vbNewLine & "Datei: " & file, True, True)
+                        Global.Update.Download.DownloadFile("http://" & My.Settings.UpdateServer & "/download/tools/onetcast/" & server & "/" & file, Application.StartupPath & "\TPLists\", "Download von: download.example/download... " & vbNewLine & vbNewLine & "Datei: " & file, True, True)
                     Loop
 
                 Catch ex As Exception
@@ -353,7 +353,7 @@ Partial Public Class Form_Main
         Dim strFolder As String
         Dim strVersion As String
         Dim bDownload As Boolean
-        sURL = "http://download.example/download/tools/onetcast/VersionsCheckServer.ddc"
+        sURL = "http://" & My.Settings.UpdateServer & "/download/tools/onetcast/VersionsCheckServer.ddc"
         Dim astr As String() = sURL.Split("/")
         strFile = astr(astr.GetUpperBound(0))
         strFolder = Application.StartupPath
@@ -379,7 +379,7 @@ Partial Public Class Form_Main
                         MsgBox(ex.Message)
                     End Try
 
-                    sURL = "http://download.example/download/tools/onetcast/ver" & strVersion & "/setup.exe"
+                    sURL = "http://" & My.Settings.UpdateServer & "/download/tools/onetcast/ver" & strVersion & "/setup.exe"
                     astr = sURL.Split("/")
                     strFile = astr(astr.GetUpperBound(0))
                     DownloadItemVersion(sURL, strFile, strFolder)

@@ -70,7 +70,7 @@ Public Class Form_OldVersion
         Dim doInstall As Boolean = False
 
 
-        Dim Url = "http://download.example/download/tool/cast/ver" & ListView1.SelectedItems(0).SubItems(1).Text & "/setup.exe"
+        Dim Url = "http://" & My.Settings.UpdateServer & "/download/tool/cast/ver" & ListView1.SelectedItems(0).SubItems(1).Text & "/setup.exe"
 
 
         Dim filename As String

@@ -1,0 +1,113 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's forms on one UI thread, as the program does, and answers the modal windows
+''' they open: each in turn takes the next queued answer, or No when none is queued. The command
+''' line's "Unbekannter Parameter" notices (the test host's own arguments) are answered OK apart.
+''' </summary>
+Public Class UI
+    Private Shared invoker As Control
+    Private Shared ReadOnly handled As New HashSet(Of Form)
+    Public Shared ReadOnly Answers As New Queue(Of Func(Of Form, DialogResult))
+    Public Shared ReadOnly Seen As New List(Of String)
+    ''' <summary>Where the stand-ins of stubs/ listen and keep their folders (README).</summary>
+    Public Shared ReadOnly StubIP As String = If(Environment.GetEnvironmentVariable("STUB_IP"), "127.0.0.1")
+    Public Shared ReadOnly StubFolder As String = If(Environment.GetEnvironmentVariable("STUB_FOLDER"), "/tmp/onet-stubs")
+
+    Private Shared Sub Start()
+        ' The program's folder is the test host's; it gets the files the build puts beside the program.
+        Dim programFolder As String = Application.StartupPath
+        IO.Directory.CreateDirectory(IO.Path.Combine(programFolder, "tmp"))
+        Dim lists As String = IO.Path.Combine(programFolder, "TPLists")
+        If IO.Directory.Exists(lists) Then IO.Directory.Delete(lists, True)
+        IO.Directory.CreateDirectory(lists)
+        For Each f In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TPLists"))
+            IO.File.Copy(f, IO.Path.Combine(lists, IO.Path.GetFileName(f)))
+        Next
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                invoker = New Control()
+                                invoker.CreateControl()
+                                Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler timer.Tick, AddressOf AnswerModal
+                                timer.Start()
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>Runs the action on the UI thread and hands back what it threw.</summary>
+    Public Shared Sub [Do](ByVal action As Action)
+        If invoker Is Nothing Then Start()
+        Dim err As Exception = Nothing
+        invoker.Invoke(Sub()
+                           Try
+                               action()
+                           Catch ex As Exception
+                               err = ex
+                           End Try
+                       End Sub)
+        If err IsNot Nothing Then Throw New Exception(err.ToString(), err)
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program afresh as it starts itself. With the update stand-in its ping and
+    ''' questions go there; without, the ping fails at once (0.0.0.0 answers nobody) and the
+    ''' program says the update server does not answer.
+    ''' </summary>
+    Public Shared Function StartProgram(Optional ByVal withUpdateServer As Boolean = False) As WindowsApplication1.Form_Main
+        Dim main As WindowsApplication1.Form_Main = Nothing
+        [Do](Sub()
+                 Seen.Clear()
+                 Answers.Clear()
+                 Dim settings = WindowsApplication1.My.MySettings.Default
+                 settings.FirstRun = False
+                 settings.NoCom = True
+                 settings.language = "Deutsch"
+                 settings.Testmode = False
+                 settings.ChannelSync = False
+                 settings.ONET_IP = StubIP
+                 settings.UpdateServerPing = If(withUpdateServer, StubIP, "0.0.0.0")
+                 settings.UpdateServer = StubIP & ":8080"
+                 WindowsApplication1.My.MyProject.Forms.Form_Main = Nothing
+                 main = WindowsApplication1.My.MyProject.Forms.Form_Main
+                 main.Show()
+             End Sub)
+        Return main
+    End Function
+
+    ''' <summary>Queues the answers for the next modal windows, in order.</summary>
+    Public Shared Sub Answer(ByVal ParamArray results() As DialogResult)
+        For Each r In results
+            Dim result = r
+            Answers.Enqueue(Function(f) result)
+        Next
+    End Sub
+
+    ''' <summary>The caption and text of a message box, or the title of another window.</summary>
+    Public Shared Function Describe(ByVal f As Form) As String
+        Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If field Is Nothing Then Return f.Text
+        Return f.Text & ": " & CStr(field.GetValue(f))
+    End Function
+
+    Private Shared Sub AnswerModal(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
+            handled.Add(f)
+            Dim text As String = Describe(f)
+            If f.Text = "Unbekannt!" Then
+                f.DialogResult = DialogResult.OK
+                Continue For
+            End If
+            Seen.Add(text)
+            Dim result As DialogResult = DialogResult.No
+            If Answers.Count > 0 Then result = Answers.Dequeue()(f)
+            If result <> DialogResult.None Then f.DialogResult = result
+        Next
+    End Sub
+End Class
