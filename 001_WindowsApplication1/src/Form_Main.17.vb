@@ -26,7 +26,7 @@ Partial Public Class Form_Main
     ''' without "x", at least one row, and a single source (and, for DVB-S, a single provider). The
     ''' row data is read from fixed ListView3 columns.
     ''' </summary>
-    Private Sub CreateChannellist()
+    Friend Sub CreateChannellist()
 
         '
         ' Check the IP Value

@@ -1,0 +1,199 @@
+''' <summary>
+''' J24: the Browser TV / DMS package (Button17 > Form6; Tools > DMS Packer; multiple-list mode).
+''' File dialogs are modal forms under Mono: the tests type the path and press Open/Save.
+''' </summary>
+Public Class PackageTests
+
+    Private Shared ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "onet-package-tests")
+
+    ''' <summary>The channel list of "Das Erste" (DVB-S2) and "ZDF" (DVB-S) from source 1, as both writers give it.</summary>
+    Private Const SatelliteList As String =
+        """CATEGORY"",""TITLE"",""SYSTEM"",""FREQ"",""SR"",""POL"",""RADIO"",""ENC"",""PIDS"",""TRACKS""" & vbCrLf &
+        """1"",""Das Erste"",""dvbs2"",11494,22000,""h"",0,0,""P5100:5101:5104:5102:5101"",""A5102""" & vbCrLf &
+        """2"",""ZDF"",""dvbs"",11953,27500,""h"",0,0,""P100:110:130:110:110"",""A110""" & vbCrLf
+
+    Private Shared Function StartWithSatellite() As WindowsApplication1.Form_Main
+        If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)
+        IO.Directory.CreateDirectory(Folder)
+        Dim main = UI.StartProgram()
+        UI.Do(Sub() main.ComboBox1.SelectedItem = "Satellit 19.2E")
+        Return main
+    End Function
+
+    ''' <summary>Selects the named rows of ListView1 and moves them to the output list (Button8).</summary>
+    Private Shared Sub AddChannels(ByVal main As WindowsApplication1.Form_Main, ByVal ParamArray names() As String)
+        UI.Do(Sub()
+                  For Each item As ListViewItem In main.ListView1.Items
+                      item.Selected = names.Contains(item.Text)
+                  Next
+                  main.Button8.PerformClick()
+              End Sub)
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Answers a file dialog as the user does: types the path into its name box and presses Open/Save.</summary>
+    Private Shared Function PickFile(ByVal path As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   f.BeginInvoke(New MethodInvoker(Sub() f.AcceptButton.PerformClick()))
+                   Return DialogResult.None
+               End Function
+    End Function
+
+    ''' <summary>Answers a Dialog7 with the list name.</summary>
+    Private Shared Function Named(ByVal name As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   CType(f, WindowsApplication1.Dialog7).TextBox1.Text = name
+                   Return DialogResult.OK
+               End Function
+    End Function
+
+    ''' <summary>
+    ''' Answers Form6: once it holds rows (at once when the current list filled it, after the
+    ''' questions about saved lists otherwise), presses its Button1 "Package erzeugen".
+    ''' </summary>
+    Private Shared Function PackWhenFilled() As Func(Of Form, DialogResult)
+        Return Function(f)
+                   Dim packer = CType(f, WindowsApplication1.Form6)
+                   Dim wait As New Timer With {.Interval = 100}
+                   AddHandler wait.Tick, Sub()
+                                             If packer.ListView1.Items.Count = 0 Then Exit Sub
+                                             wait.Stop()
+                                             packer.Button1.PerformClick()
+                                         End Sub
+                   wait.Start()
+                   Return DialogResult.None
+               End Function
+    End Function
+
+    Private Shared Function ReadZip(ByVal path As String) As Dictionary(Of String, String)
+        Dim entries As New Dictionary(Of String, String)
+        Using zip = Ionic.Zip.ZipFile.Read(path)
+            For Each entry In zip.Entries
+                Using reader As New IO.StreamReader(entry.OpenReader())
+                    entries(entry.FileName) = reader.ReadToEnd()
+                End Using
+            Next
+        End Using
+        Return entries
+    End Function
+
+    ''' <summary>
+    ''' Button17 with the three deliveries of Dialog5: OK saves the ZIP, Cancel loads and saves it,
+    ''' Abort loads dmspackage.zip from beside the program. The list sits under its source and the
+    ''' name of its transponder list; DVB-S and DVB-S2 rows of one source make one list.
+    ''' </summary>
+    <Theory>
+    <InlineData(DialogResult.OK, True, False)>
+    <InlineData(DialogResult.Cancel, True, True)>
+    <InlineData(DialogResult.Abort, False, True)>
+    Public Sub Browser_TV_list_is_packed_for_each_delivery(ByVal delivery As DialogResult, ByVal saved As Boolean, ByVal loaded As Boolean)
+        Dim main = StartWithSatellite()
+        AddChannels(main, "Das Erste", "ZDF")
+        Dim zipPath = IO.Path.Combine(Folder, "package.zip")
+        Dim uploads = IO.Path.Combine(UI.StubFolder, "receiver", "upload")
+        If IO.Directory.Exists(uploads) Then IO.Directory.Delete(uploads, True)
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answer(delivery)
+        If saved Then UI.Answers.Enqueue(PickFile(zipPath))
+        If loaded Then UI.Answer(DialogResult.OK)
+        UI.Do(Sub() main.Button17.PerformClick())
+
+        Assert.Equal(saved, IO.File.Exists(zipPath))
+        Dim uploaded = IO.Path.Combine(uploads, If(saved, "package.zip", "dmspackage.zip"))
+        Assert.Equal(loaded, IO.File.Exists(uploaded))
+        If loaded Then Assert.Contains(UI.Seen, Function(s) s.StartsWith("Upload: Die Datei wurde zur Octopus NET übertragen"))
+        Dim entries = ReadZip(If(saved, zipPath, uploaded))
+        Assert.Equal("1/Satellit 19.2E.csv", entries.Keys.Single())
+        Assert.Equal(SatelliteList, entries("1/Satellit 19.2E.csv"))
+        Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "tmp")))
+    End Sub
+
+    ''' <summary>Dialog5's fourth choice (Retry) saves the current list as a single channel list.</summary>
+    <Fact>
+    Public Sub Fourth_choice_saves_the_single_channel_list()
+        Dim main = StartWithSatellite()
+        AddChannels(main, "Das Erste", "ZDF")
+        Dim listPath = IO.Path.Combine(Folder, "ChannelList.csv")
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answer(DialogResult.Retry)
+        UI.Answers.Enqueue(PickFile(listPath))
+        UI.Do(Sub() main.Button17.PerformClick())
+
+        Assert.Equal(SatelliteList, IO.File.ReadAllText(listPath))
+        Assert.Empty(IO.Directory.GetFiles(Folder, "*.zip"))
+    End Sub
+
+    ''' <summary>Multiple-list mode: two lists named through Dialog7 are both in the one package.</summary>
+    <Fact>
+    Public Sub Two_named_lists_are_in_one_package()
+        Dim main = StartWithSatellite()
+        UI.Answers.Enqueue(Named("Liste A"))
+        UI.Do(Sub() main.CheckBox7.Checked = True)
+        AddChannels(main, "Das Erste")
+        UI.Answers.Enqueue(Named("Liste B"))
+        UI.Do(Sub() main.Button24.PerformClick())
+        AddChannels(main, "ZDF", "Bayern 3")
+        Dim zipPath = IO.Path.Combine(Folder, "lists.zip")
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answer(DialogResult.OK)
+        UI.Answers.Enqueue(PickFile(zipPath))
+        UI.Do(Sub() main.Button17.PerformClick())
+
+        Dim entries = ReadZip(zipPath)
+        Assert.Equal({"1/Liste A.csv", "1/Liste B.csv"}, entries.Keys.OrderBy(Function(k) k))
+        Assert.Contains("""Das Erste""", entries("1/Liste A.csv"))
+        Assert.DoesNotContain("""ZDF""", entries("1/Liste A.csv"))
+        Assert.Contains("""ZDF""", entries("1/Liste B.csv"))
+        Assert.Contains("""Bayern 3""", entries("1/Liste B.csv"))
+        UI.Answer(DialogResult.Yes)
+        UI.Do(Sub() main.CheckBox7.Checked = False)
+    End Sub
+
+    ''' <summary>
+    ''' Tools > DMS Packer takes a saved channel list, asks its source (Dialog2, titled with the
+    ''' file's name) and packs it with Dialog6.
+    ''' </summary>
+    <Fact>
+    Public Sub DMS_Packer_packs_a_saved_channel_list_under_the_source_asked()
+        Dim main = StartWithSatellite()
+        Dim listPath = IO.Path.Combine(Folder, "Astra.csv")
+        IO.File.WriteAllText(listPath, SatelliteList)
+        Dim zipPath = IO.Path.Combine(Folder, "packer.zip")
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answers.Enqueue(PickFile(listPath))
+        UI.Answers.Enqueue(Function(f)
+                               CType(f, WindowsApplication1.Dialog2).ComboBox1.SelectedItem = "3"
+                               Return DialogResult.OK
+                           End Function)
+        UI.Answer(DialogResult.OK)
+        UI.Answers.Enqueue(PickFile(zipPath))
+        UI.Do(Sub() main.DMSPackerToolStripMenuItem.PerformClick())
+
+        Assert.Contains("Astra.csv", UI.Seen)
+        Assert.Equal(SatelliteList, ReadZip(zipPath)("3/Astra.csv"))
+    End Sub
+
+    ''' <summary>
+    ''' Channels from two sources are refused by the writer: no list reaches the packer, which then
+    ''' only offers saved lists.
+    ''' </summary>
+    <Fact>
+    Public Sub Mixed_source_list_is_refused()
+        Dim main = StartWithSatellite()
+        AddChannels(main, "Das Erste")
+        UI.Do(Sub() main.ComboBox2.SelectedIndex = 1)
+        AddChannels(main, "ZDF")
+        UI.Answer(DialogResult.OK)
+        UI.Answers.Enqueue(Function(f) DialogResult.None)
+        UI.Answer(DialogResult.Cancel)
+        UI.Do(Sub() main.Button17.PerformClick())
+
+        Assert.Contains(UI.Seen, Function(s) s.StartsWith("Fehler in Listenzusammenstellung...: Es befinden sich unterschiedliche Systeme"))
+        Assert.DoesNotContain(UI.Seen, Function(s) s.StartsWith("DMS Package laden"))
+    End Sub
+
+End Class
