@@ -334,7 +334,7 @@ Partial Public Class Form_Main
             Writer.Close()
             Reader.Close()
             Stream.Close()
-            AboutBox1.Close()
+            Form5.Close()
 
         Catch ex As Exception
             Dim sw = New StreamWriter(Application.StartupPath & "\DDCGLog.txt")

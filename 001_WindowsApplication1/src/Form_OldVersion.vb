@@ -164,7 +164,7 @@ Public Class Form_OldVersion
             objBR.Close()
             objFS.Close()
 
-            AboutBox1.Close()
+            Form5.Close()
 
         Catch ex As Exception
             Dim sw As StreamWriter = New StreamWriter(Application.StartupPath & "\DDCGLog.txt")

@@ -130,7 +130,7 @@ Public Class Download
             Loop
         Catch
         End Try
-        DownloadStatus.Close()
+        DownloadStatus.Hide()
         readerFileList.Close()
         If KillFileList = True Then
             IO.File.Delete(Destination & "\filelist.ddc")
