@@ -1,4 +1,5 @@
-Imports System.Threading
+' The program's windows live on the one UI thread below: the test classes must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Runs the program's forms on one UI thread, as the program does, and answers the modal windows
@@ -18,12 +19,7 @@ Public Class UI
         ' The program's folder is the test host's; it gets the files the build puts beside the program.
         Dim programFolder As String = Application.StartupPath
         IO.Directory.CreateDirectory(IO.Path.Combine(programFolder, "tmp"))
-        Dim lists As String = IO.Path.Combine(programFolder, "TPLists")
-        If IO.Directory.Exists(lists) Then IO.Directory.Delete(lists, True)
-        IO.Directory.CreateDirectory(lists)
-        For Each f In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TPLists"))
-            IO.File.Copy(f, IO.Path.Combine(lists, IO.Path.GetFileName(f)))
-        Next
+        CopyBundledLists()
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 invoker = New Control()
@@ -38,6 +34,16 @@ Public Class UI
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         ready.WaitOne()
+    End Sub
+
+    ''' <summary>Puts the bundled transponder lists, as the build ships them, beside the program.</summary>
+    Public Shared Sub CopyBundledLists()
+        Dim lists As String = IO.Path.Combine(Application.StartupPath, "TPLists")
+        If IO.Directory.Exists(lists) Then IO.Directory.Delete(lists, True)
+        IO.Directory.CreateDirectory(lists)
+        For Each f In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TPLists"))
+            IO.File.Copy(f, IO.Path.Combine(lists, IO.Path.GetFileName(f)))
+        Next
     End Sub
 
     ''' <summary>Runs the action on the UI thread and hands back what it threw.</summary>
@@ -57,13 +63,19 @@ Public Class UI
     ''' <summary>
     ''' Starts the program afresh as it starts itself. With the update stand-in its ping and
     ''' questions go there; without, the ping fails at once (0.0.0.0 answers nobody) and the
-    ''' program says the update server does not answer.
+    ''' program says the update server does not answer. The answers given are queued for the
+    ''' start's own windows.
     ''' </summary>
-    Public Shared Function StartProgram(Optional ByVal withUpdateServer As Boolean = False) As WindowsApplication1.Form_Main
+    Public Shared Function StartProgram(Optional ByVal withUpdateServer As Boolean = False, Optional ByVal startAnswers As IEnumerable(Of Func(Of Form, DialogResult)) = Nothing) As WindowsApplication1.Form_Main
         Dim main As WindowsApplication1.Form_Main = Nothing
         [Do](Sub()
                  Seen.Clear()
                  Answers.Clear()
+                 If startAnswers IsNot Nothing Then
+                     For Each a In startAnswers
+                         Answers.Enqueue(a)
+                     Next
+                 End If
                  Dim settings = WindowsApplication1.My.MySettings.Default
                  settings.FirstRun = False
                  settings.NoCom = True

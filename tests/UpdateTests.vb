@@ -1,6 +1,3 @@
-' The program's windows live on the one UI thread of UI.vb: the test classes must not run side by side.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' J2, J3, J30 and J33 against the update stand-in, which serves what each test writes below
 ''' $STUB_FOLDER/update (at start: the same list token and version as the program's own).
@@ -22,12 +19,7 @@ Public Class UpdateTests
         If IO.Directory.Exists(IO.Path.Combine(UI.StubFolder, "j33")) Then IO.Directory.Delete(IO.Path.Combine(UI.StubFolder, "j33"), True)
         IO.File.Delete(setupPath)
         ' The next start finds the bundled lists again.
-        Dim lists As String = IO.Path.Combine(Application.StartupPath, "TPLists")
-        IO.Directory.Delete(lists, True)
-        IO.Directory.CreateDirectory(lists)
-        For Each f In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TPLists"))
-            IO.File.Copy(f, IO.Path.Combine(lists, IO.Path.GetFileName(f)))
-        Next
+        UI.CopyBundledLists()
     End Sub
 
     Private Shared Sub Serve(ByVal path As String, ByVal content As Object)
@@ -37,21 +29,8 @@ Public Class UpdateTests
         IO.File.WriteAllBytes(file, content)
     End Sub
 
-    ''' <summary>
-    ''' UI.StartProgram(True), with these answers for the start's own windows: StartProgram empties
-    ''' UI.Answers first, so they are queued when it sets the first setting.
-    ''' </summary>
     Private Shared Function Start(ByVal ParamArray answers() As Func(Of Form, DialogResult)) As WindowsApplication1.Form_Main
-        Dim settings = WindowsApplication1.My.MySettings.Default
-        Dim queue As ComponentModel.PropertyChangedEventHandler = Nothing
-        queue = Sub(sender, e)
-                    RemoveHandler settings.PropertyChanged, queue
-                    For Each a In answers
-                        UI.Answers.Enqueue(a)
-                    Next
-                End Sub
-        AddHandler settings.PropertyChanged, queue
-        Return UI.StartProgram(True)
+        Return UI.StartProgram(True, answers)
     End Function
 
     Private Shared Function Reply(ByVal result As DialogResult) As Func(Of Form, DialogResult)
