@@ -140,9 +140,8 @@ Partial Public Class Form_Main
                             TextBox1.Text = TextBox1.Text & ",18,17,16"
                         End If
                         ' Label21 being visible selects test mode. There the CI choice comes from
-                        ' the TestMode radio buttons instead of column 17, and the PMT PID is read
-                        ' from ListView1's selection. That list then needs a selected item, or the
-                        ' exception ends the build here.
+                        ' the TestMode radio buttons instead of column 17; the PMT PID is still the
+                        ' row's column 8.
                         If Label21.Visible = False Then
                             ' "FTA" adds no CI parameters. "Auto CI" adds only x_pmt, and "CI 1"
                             ' to "CI 4" add x_pmt plus the matching x_ci number. Any other text
@@ -168,19 +167,19 @@ Partial Public Class Form_Main
                             End If
                         Else ' testMode
                             If TestModeAutoCI.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text
                             End If
                             If TestModeCI1.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
                             End If
                             If TestmodeCI2.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
                             End If
                             If TestmodeCI3.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
                             End If
                             If TestmodeCI4.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
                             End If
                             ' No CI parameters are added in this mode.
                             If TestModeNoCI.Checked = True Then
@@ -241,19 +240,19 @@ Partial Public Class Form_Main
                             End If
                         Else ' testmode
                             If TestModeAutoCI.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text
                             End If
                             If TestModeCI1.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
                             End If
                             If TestmodeCI2.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
                             End If
                             If TestmodeCI3.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
                             End If
                             If TestmodeCI4.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
                             End If
                             If TestModeNoCI.Checked = True Then
                                 TextBox1.Text = TextBox1.Text
@@ -314,19 +313,19 @@ Partial Public Class Form_Main
                             End If
                         Else 'testmode
                             If TestModeAutoCI.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text
                             End If
                             If TestModeCI1.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
                             End If
                             If TestmodeCI2.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
                             End If
                             If TestmodeCI3.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
                             End If
                             If TestmodeCI4.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
                             End If
                             If TestModeNoCI.Checked = True Then
                                 TextBox1.Text = TextBox1.Text
@@ -382,19 +381,19 @@ Partial Public Class Form_Main
                             End If
                         Else 'testmode
                             If TestModeAutoCI.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text
                             End If
                             If TestModeCI1.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=1"
                             End If
                             If TestmodeCI2.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=2"
                             End If
                             If TestmodeCI3.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=3"
                             End If
                             If TestmodeCI4.Checked = True Then
-                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView1.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
+                                TextBox1.Text = TextBox1.Text & "&x_pmt=" & ListView3.SelectedItems(0).SubItems(8).Text & "&x_ci=4"
                             End If
                             If TestModeNoCI.Checked = True Then
                                 TextBox1.Text = TextBox1.Text

@@ -422,7 +422,7 @@ Partial Public Class Form_Main
         ' Delete Key = Delete Selected
         '
 
-        If e.KeyCode = Keys.Delete Then Button5.PerformClick()
+        If e.KeyCode = Keys.Delete Then Button9.PerformClick()
 
         '
         ' F12 = Play Starter

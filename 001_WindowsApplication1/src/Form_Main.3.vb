@@ -137,7 +137,7 @@ skipa1:
                 Next
             Next
         End If
-        For Each Item1 As ListViewItem In ListView1.Items
+        For Each Item1 As ListViewItem In ListView1.Items.Cast(Of ListViewItem).ToArray()
             Try
                 If Item1.SubItems(3).Text = TestTNR Then
                     Try
@@ -201,6 +201,8 @@ skipa1:
                             .SubItems.Add("6670")
                             .SubItems.Add("5")
                             .SubItems.Add(Item1.SubItems(15).Text)
+                            .SubItems.Add(Item1.SubItems(16).Text)
+                            .SubItems.Add(Item1.SubItems(17).Text)
                         End With
                     Catch
                     End Try
@@ -297,7 +299,7 @@ skipa1:
                 Next
             Next
         End If
-        For Each Item1 As ListViewItem In ListView1.Items
+        For Each Item1 As ListViewItem In ListView1.Items.Cast(Of ListViewItem).ToArray()
             Try
                 If Item1.SubItems(3).Text = TestTNR Then
                     Try
@@ -356,8 +358,7 @@ skipa1:
                             .SubItems.Add("6670")
                             .SubItems.Add("5")
                             .SubItems.Add(Item1.SubItems(15).Text)
-                            ' Source columns 16 and 17 are carried only in complete-transponder
-                            ' rows, at subitems 23 and 24.
+                            ' Source columns 15 to 17 land at subitems 22 to 24, as in every add path.
                             .SubItems.Add(Item1.SubItems(16).Text)
                             .SubItems.Add(Item1.SubItems(17).Text)
                         End With
