@@ -1,6 +1,3 @@
-' All tests drive the one program on the one UI thread of UI.vb, so test classes must not run in parallel.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' J11-J18: the output list ListView3 (add, add a whole transponder, remove, reorder, mode switch,
 ''' CI, LAN ports, advanced multicast settings), run from the program's start on a transponder
@@ -41,10 +38,6 @@ Public Class OutputListTests
         IO.File.WriteAllText(path.Replace("\", IO.Path.DirectorySeparatorChar), String.Join(vbCrLf, lines) & vbCrLf, Text.Encoding.GetEncoding(1252))
         Dim main = UI.StartProgram()
         UI.Do(Sub()
-                  ' A fresh process starts with these; the test host keeps the module's state.
-                  WindowsApplication1.Counter = 1
-                  WindowsApplication1.AskForSaveChanges = False
-                  WindowsApplication1.delete = False
                   main.LastOpenDocument1ToolStripMenuItem.PerformClick()
                   If multicast Then main.CheckBox1.Checked = True
               End Sub)

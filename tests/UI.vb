@@ -85,6 +85,10 @@ Public Class UI
                  settings.ONET_IP = StubIP
                  settings.UpdateServerPing = If(withUpdateServer, StubIP, "0.0.0.0")
                  settings.UpdateServer = StubIP & ":8080"
+                 ' A fresh process starts with these; the test host keeps the module's state.
+                 WindowsApplication1.Counter = 1
+                 WindowsApplication1.AskForSaveChanges = False
+                 WindowsApplication1.delete = False
                  WindowsApplication1.My.MyProject.Forms.Form_Main = Nothing
                  main = WindowsApplication1.My.MyProject.Forms.Form_Main
                  main.Show()
