@@ -405,6 +405,7 @@ Partial Public Class Form_Main
         ListView3.Items.Clear()
 
         ListView1.Items.Clear()
+        ListView4.Items.Clear()
 
         Dim IClear As Integer
 

@@ -512,9 +512,10 @@ Partial Public Class Form_Main
         Else : CheckBox4.Enabled = True
         End If
 
-        ' Every change rebuilds ListView1 from the last loaded transponder list, clearing it first
-        ' so the new filter state applies to all rows.
+        ' Every change rebuilds ListView1 and ListView4 from the last loaded transponder list,
+        ' clearing them first so the new filter state applies to all rows.
         ListView1.Items.Clear()
+        ListView4.Items.Clear()
         loadCSV(LetzteGeladeneTransponderliste)
         ' The TextBox6 filter is applied again only when it holds text. An empty box leaves the
         ' full reloaded list.
@@ -530,6 +531,7 @@ Partial Public Class Form_Main
         End If
 
         ListView1.Items.Clear()
+        ListView4.Items.Clear()
         loadCSV(LetzteGeladeneTransponderliste)
         If TextBox6.Text <> "" Then
             TextBox6Refresh()
@@ -543,6 +545,7 @@ Partial Public Class Form_Main
         End If
 
         ListView1.Items.Clear()
+        ListView4.Items.Clear()
         loadCSV(LetzteGeladeneTransponderliste)
         If TextBox6.Text <> "" Then
             TextBox6Refresh()
@@ -556,6 +559,7 @@ Partial Public Class Form_Main
         End If
 
         ListView1.Items.Clear()
+        ListView4.Items.Clear()
         loadCSV(LetzteGeladeneTransponderliste)
         If TextBox6.Text <> "" Then
             TextBox6Refresh()

@@ -12,8 +12,11 @@ Public Class ListViewComparer
     End Sub
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-        Dim a As String = CType(x, ListViewItem).SubItems(SortColumn).Text
-        Dim b As String = CType(y, ListViewItem).SubItems(SortColumn).Text
+        ' While loadCSV fills the list (RefreshListView2), rows keep the name order of the file, so
+        ' the row added last stays last; loadCSV sorts by the chosen column when it is done.
+        If RefreshListView2 Then Return String.Compare(CType(x, ListViewItem).Text, CType(y, ListViewItem).Text)
+        Dim a As String = Cell(x)
+        Dim b As String = Cell(y)
         Dim result As Integer
         If IsNumeric(a) And IsNumeric(b) Then
             result = CDbl(a).CompareTo(CDbl(b))
@@ -22,6 +25,13 @@ Public Class ListViewComparer
         End If
         If SortOrder = SortOrder.Descending Then Return -result
         Return result
+    End Function
+
+    ' A row is sorted in as soon as it is added, before its other columns are; a column it does
+    ' not have yet counts as empty.
+    Private Function Cell(ByVal item As ListViewItem) As String
+        If SortColumn < item.SubItems.Count Then Return item.SubItems(SortColumn).Text
+        Return ""
     End Function
 
 End Class
