@@ -1,6 +1,3 @@
-' All tests drive the one program on UI's single thread, so no two may run at once.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The left-hand channel list: loading a transponder list (bundled, from a file, from the recent
 ''' files), its filters, the DVB-S source, the quick search, the column sort and the preview.

@@ -112,6 +112,8 @@ Public Class UI
     End Function
 
     Private Shared Sub AnswerModal(ByVal sender As Object, ByVal e As EventArgs)
+        ' Mono shows the same file dialog form again for the next ShowDialog.
+        handled.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
             handled.Add(f)
