@@ -37,20 +37,11 @@ Public Class ChannelListTests
         Return path
     End Function
 
-    ''' <summary>Answers an open file dialog (a modal form under Mono) by typing the path and clicking Open.</summary>
-    Private Shared Function PickFile(ByVal path As String) As Func(Of Form, DialogResult)
-        Return Function(f)
-                   f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
-                   f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
-                   Return DialogResult.None
-               End Function
-    End Function
-
     ''' <summary>Starts the program and opens the list through Datei > Öffne Transponderliste aus Datei.</summary>
     Private Shared Function StartWithList() As WindowsApplication1.Form_Main
         Dim path As String = WriteList()
         Dim main = UI.StartProgram()
-        UI.Answers.Enqueue(PickFile(path))
+        UI.Answers.Enqueue(UI.PickFile(path))
         UI.Do(Sub() main.ÖffneTransponderlisteAusDateiToolStripMenuItem.PerformClick())
         Return main
     End Function
@@ -203,7 +194,7 @@ Public Class ChannelListTests
         Dim url As String = Preview(main, main.ListView1, "Das Erste")
         Assert.Equal("rtsp://@" & UI.StubIP & "/?src=1&freq=11494&pol=h&msys=dvbs2&sr=22000&pids=0,5100,5101,5104,5102,5101", url)
 
-        UI.Answers.Enqueue(PickFile(vlc))
+        UI.Answers.Enqueue(UI.PickFile(vlc))
         UI.Do(Sub() main.VLCProgramToolStripMenuItem.PerformClick())
         Assert.Equal(vlc, WindowsApplication1.My.MySettings.Default.VLCExecutivePath)
 

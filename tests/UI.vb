@@ -89,11 +89,21 @@ Public Class UI
                  WindowsApplication1.Counter = 1
                  WindowsApplication1.AskForSaveChanges = False
                  WindowsApplication1.delete = False
+                 WindowsApplication1.EPGOn = False
                  WindowsApplication1.My.MyProject.Forms.Form_Main = Nothing
                  main = WindowsApplication1.My.MyProject.Forms.Form_Main
                  main.Show()
              End Sub)
         Return main
+    End Function
+
+    ''' <summary>Answers a file dialog (a modal form under Mono) by typing the path and clicking Open or Save.</summary>
+    Public Shared Function PickFile(ByVal path As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
+                   f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                   Return DialogResult.None
+               End Function
     End Function
 
     ''' <summary>Queues the answers for the next modal windows, in order.</summary>
@@ -112,11 +122,11 @@ Public Class UI
     End Function
 
     Private Shared Sub AnswerModal(ByVal sender As Object, ByVal e As EventArgs)
-        ' Mono shows the same file dialog form again for the next ShowDialog.
-        handled.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
             handled.Add(f)
+            ' Mono shows the same file dialog form again for the next ShowDialog.
+            AddHandler f.VisibleChanged, Sub(o, ev) If Not f.Visible Then handled.Remove(f)
             Dim text As String = Describe(f)
             If f.Text = "Unbekannt!" Then
                 f.DialogResult = DialogResult.OK
