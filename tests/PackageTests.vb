@@ -1,16 +1,15 @@
 ''' <summary>
 ''' J24: the Browser TV / DMS package (Button17 > Form6; Tools > DMS Packer; multiple-list mode).
-''' File dialogs are modal forms under Mono: the tests type the path and press Open/Save.
 ''' </summary>
 Public Class PackageTests
 
     Private Shared ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "onet-package-tests")
 
     ''' <summary>The channel list of "Das Erste" (DVB-S2) and "ZDF" (DVB-S) from source 1, as both writers give it.</summary>
-    Private Const SatelliteList As String =
-        """CATEGORY"",""TITLE"",""SYSTEM"",""FREQ"",""SR"",""POL"",""RADIO"",""ENC"",""PIDS"",""TRACKS""" & vbCrLf &
-        """1"",""Das Erste"",""dvbs2"",11494,22000,""h"",0,0,""P5100:5101:5104:5102:5101"",""A5102""" & vbCrLf &
-        """2"",""ZDF"",""dvbs"",11953,27500,""h"",0,0,""P100:110:130:110:110"",""A110""" & vbCrLf
+    Private Shared ReadOnly SatelliteList As String = String.Concat(
+        {"""CATEGORY"",""TITLE"",""SYSTEM"",""FREQ"",""SR"",""POL"",""RADIO"",""ENC"",""PIDS"",""TRACKS""",
+         """1"",""Das Erste"",""dvbs2"",11494,22000,""h"",0,0,""P5100:5101:5104:5102:5101"",""A5102""",
+         """2"",""ZDF"",""dvbs"",11953,27500,""h"",0,0,""P100:110:130:110:110"",""A110"""}.Select(Function(l) l & Environment.NewLine))
 
     Private Shared Function StartWithSatellite() As WindowsApplication1.Form_Main
         If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)
@@ -30,19 +29,6 @@ Public Class PackageTests
               End Sub)
     End Sub
 
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    ''' <summary>Answers a file dialog as the user does: types the path into its name box and presses Open/Save.</summary>
-    Private Shared Function PickFile(ByVal path As String) As Func(Of Form, DialogResult)
-        Return Function(f)
-                   AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                   f.BeginInvoke(New MethodInvoker(Sub() f.AcceptButton.PerformClick()))
-                   Return DialogResult.None
-               End Function
-    End Function
-
     ''' <summary>Answers a Dialog7 with the list name.</summary>
     Private Shared Function Named(ByVal name As String) As Func(Of Form, DialogResult)
         Return Function(f)
@@ -53,21 +39,50 @@ Public Class PackageTests
 
     ''' <summary>
     ''' Answers Form6: once it holds rows (at once when the current list filled it, after the
-    ''' questions about saved lists otherwise), presses its Button1 "Package erzeugen".
+    ''' questions about saved lists otherwise), gives the first row a new name if asked and presses
+    ''' its Button1 "Package erzeugen".
     ''' </summary>
-    Private Shared Function PackWhenFilled() As Func(Of Form, DialogResult)
+    Private Shared Function PackWhenFilled(Optional ByVal rename As String = Nothing) As Func(Of Form, DialogResult)
         Return Function(f)
                    Dim packer = CType(f, WindowsApplication1.Form6)
-                   Dim wait As New Timer With {.Interval = 100}
+                   Dim wait As New System.Windows.Forms.Timer With {.Interval = 100}
+                   Dim ticks As Integer = 0
                    AddHandler wait.Tick, Sub()
-                                             If packer.ListView1.Items.Count = 0 Then Exit Sub
+                                             ticks += 1
+                                             If packer.ListView1.Items.Count = 0 And ticks < 100 Then Exit Sub
                                              wait.Stop()
+                                             ' Without rows after ten seconds, the form is closed and the test fails on what is missing.
+                                             If ticks >= 100 Then packer.Close() : Exit Sub
+                                             If rename IsNot Nothing Then
+                                                 packer.ListView1.Items(0).Selected = True
+                                                 packer.TextBox1.Text = rename
+                                             End If
                                              packer.Button1.PerformClick()
                                          End Sub
                    wait.Start()
                    Return DialogResult.None
                End Function
     End Function
+
+    ''' <summary>Answers a dialog of the program by pressing its named button, as the user does.</summary>
+    Private Shared Function Press(Of T As Form)(ByVal button As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   CType(DirectCast(f, T).Controls.Find(button, True)(0), Button).PerformClick()
+                   Return DialogResult.None
+               End Function
+    End Function
+
+    ''' <summary>
+    ''' Button17, with Form6 packing at once, the named delivery button of Dialog5 pressed, the file
+    ''' dialog (if any) given the path and the next windows the answers.
+    ''' </summary>
+    Private Shared Sub PackCurrentList(ByVal main As WindowsApplication1.Form_Main, ByVal delivery As String, ByVal path As String, ByVal ParamArray thenAnswers() As DialogResult)
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answers.Enqueue(Press(Of WindowsApplication1.Dialog5)(delivery))
+        If path IsNot Nothing Then UI.Answers.Enqueue(UI.PickFile(path))
+        UI.Answer(thenAnswers)
+        UI.Do(Sub() main.Button17.PerformClick())
+    End Sub
 
     Private Shared Function ReadZip(ByVal path As String) As Dictionary(Of String, String)
         Dim entries As New Dictionary(Of String, String)
@@ -82,25 +97,21 @@ Public Class PackageTests
     End Function
 
     ''' <summary>
-    ''' Button17 with the three deliveries of Dialog5: OK saves the ZIP, Cancel loads and saves it,
-    ''' Abort loads dmspackage.zip from beside the program. The list sits under its source and the
+    ''' Button17 with the three deliveries of Dialog5: "ablegen" saves the ZIP, "laden und ablegen"
+    ''' loads and saves it, "direkt laden" loads dmspackage.zip from beside the program. The list sits under its source and the
     ''' name of its transponder list; DVB-S and DVB-S2 rows of one source make one list.
     ''' </summary>
     <Theory>
-    <InlineData(DialogResult.OK, True, False)>
-    <InlineData(DialogResult.Cancel, True, True)>
-    <InlineData(DialogResult.Abort, False, True)>
-    Public Sub Browser_TV_list_is_packed_for_each_delivery(ByVal delivery As DialogResult, ByVal saved As Boolean, ByVal loaded As Boolean)
+    <InlineData("Create", True, False)>
+    <InlineData("Create_and_Load", True, True)>
+    <InlineData("Load", False, True)>
+    Public Sub Browser_TV_list_is_packed_for_each_delivery(ByVal delivery As String, ByVal saved As Boolean, ByVal loaded As Boolean)
         Dim main = StartWithSatellite()
         AddChannels(main, "Das Erste", "ZDF")
         Dim zipPath = IO.Path.Combine(Folder, "package.zip")
         Dim uploads = IO.Path.Combine(UI.StubFolder, "receiver", "upload")
         If IO.Directory.Exists(uploads) Then IO.Directory.Delete(uploads, True)
-        UI.Answers.Enqueue(PackWhenFilled())
-        UI.Answer(delivery)
-        If saved Then UI.Answers.Enqueue(PickFile(zipPath))
-        If loaded Then UI.Answer(DialogResult.OK)
-        UI.Do(Sub() main.Button17.PerformClick())
+        PackCurrentList(main, delivery, If(saved, zipPath, Nothing), If(loaded, {DialogResult.OK}, {}))
 
         Assert.Equal(saved, IO.File.Exists(zipPath))
         Dim uploaded = IO.Path.Combine(uploads, If(saved, "package.zip", "dmspackage.zip"))
@@ -112,16 +123,13 @@ Public Class PackageTests
         Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "tmp")))
     End Sub
 
-    ''' <summary>Dialog5's fourth choice (Retry) saves the current list as a single channel list.</summary>
+    ''' <summary>Dialog5's fourth choice ("Channel Datei erzeugen") saves the current list as a single channel list.</summary>
     <Fact>
     Public Sub Fourth_choice_saves_the_single_channel_list()
         Dim main = StartWithSatellite()
         AddChannels(main, "Das Erste", "ZDF")
         Dim listPath = IO.Path.Combine(Folder, "ChannelList.csv")
-        UI.Answers.Enqueue(PackWhenFilled())
-        UI.Answer(DialogResult.Retry)
-        UI.Answers.Enqueue(PickFile(listPath))
-        UI.Do(Sub() main.Button17.PerformClick())
+        PackCurrentList(main, "Button1", listPath)
 
         Assert.Equal(SatelliteList, IO.File.ReadAllText(listPath))
         Assert.Empty(IO.Directory.GetFiles(Folder, "*.zip"))
@@ -138,10 +146,7 @@ Public Class PackageTests
         UI.Do(Sub() main.Button24.PerformClick())
         AddChannels(main, "ZDF", "Bayern 3")
         Dim zipPath = IO.Path.Combine(Folder, "lists.zip")
-        UI.Answers.Enqueue(PackWhenFilled())
-        UI.Answer(DialogResult.OK)
-        UI.Answers.Enqueue(PickFile(zipPath))
-        UI.Do(Sub() main.Button17.PerformClick())
+        PackCurrentList(main, "Create", zipPath)
 
         Dim entries = ReadZip(zipPath)
         Assert.Equal({"1/Liste A.csv", "1/Liste B.csv"}, entries.Keys.OrderBy(Function(k) k))
@@ -155,7 +160,7 @@ Public Class PackageTests
 
     ''' <summary>
     ''' Tools > DMS Packer takes a saved channel list, asks its source (Dialog2, titled with the
-    ''' file's name) and packs it with Dialog6.
+    ''' file's name) and packs it with Dialog6 under the name edited in TextBox1.
     ''' </summary>
     <Fact>
     Public Sub DMS_Packer_packs_a_saved_channel_list_under_the_source_asked()
@@ -163,18 +168,37 @@ Public Class PackageTests
         Dim listPath = IO.Path.Combine(Folder, "Astra.csv")
         IO.File.WriteAllText(listPath, SatelliteList)
         Dim zipPath = IO.Path.Combine(Folder, "packer.zip")
-        UI.Answers.Enqueue(PackWhenFilled())
-        UI.Answers.Enqueue(PickFile(listPath))
+        UI.Answers.Enqueue(PackWhenFilled("Astra 19.2E"))
+        UI.Answers.Enqueue(UI.PickFile(listPath))
         UI.Answers.Enqueue(Function(f)
                                CType(f, WindowsApplication1.Dialog2).ComboBox1.SelectedItem = "3"
                                Return DialogResult.OK
                            End Function)
-        UI.Answer(DialogResult.OK)
-        UI.Answers.Enqueue(PickFile(zipPath))
+        UI.Answers.Enqueue(Press(Of WindowsApplication1.Dialog6)("Create"))
+        UI.Answers.Enqueue(UI.PickFile(zipPath))
         UI.Do(Sub() main.DMSPackerToolStripMenuItem.PerformClick())
 
         Assert.Contains("Astra.csv", UI.Seen)
-        Assert.Equal(SatelliteList, ReadZip(zipPath)("3/Astra.csv"))
+        Assert.Equal(SatelliteList, ReadZip(zipPath)("3/Astra 19.2E.csv"))
+    End Sub
+
+    ''' <summary>A saved list without rows does not tell its system: SelectSystem asks, Cancel is DVB-C (no source).</summary>
+    <Fact>
+    Public Sub DMS_Packer_asks_the_system_of_a_list_that_does_not_tell_it()
+        Dim main = StartWithSatellite()
+        Dim listPath = IO.Path.Combine(Folder, "Leer.csv")
+        IO.File.WriteAllText(listPath, SatelliteList.Split({Environment.NewLine}, StringSplitOptions.None)(0) & Environment.NewLine)
+        Dim zipPath = IO.Path.Combine(Folder, "empty.zip")
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answers.Enqueue(UI.PickFile(listPath))
+        UI.Answers.Enqueue(Press(Of WindowsApplication1.SelectSystem)("Cancel_Button"))
+        UI.Answers.Enqueue(Press(Of WindowsApplication1.Dialog6)("Create"))
+        UI.Answers.Enqueue(UI.PickFile(zipPath))
+        UI.Do(Sub() main.DMSPackerToolStripMenuItem.PerformClick())
+
+        Assert.Contains("Für was für ein System ist die ausgewählte Datei", UI.Seen)
+        Assert.DoesNotContain("Leer.csv", UI.Seen)
+        Assert.Equal({"0/Leer.csv"}, ReadZip(zipPath).Keys)
     End Sub
 
     ''' <summary>

@@ -123,7 +123,8 @@ Partial Public Class Form_Main
                 BW = BW.Replace(" ", "")
                 ScoReader.Close()
 
-                Dim s() As String = Datei.Split("\")
+                ' Under Mono the file name follows a "/", so both separators end the folder.
+                Dim s() As String = Datei.Split("\"c, "/"c)
 
                 Dim FoundItem As String = s(s.GetUpperBound(0))
 
