@@ -68,6 +68,7 @@ Partial Public Class Form_Main
                 Next
 
                 savelist.Close()
+                AskForSaveChanges = False
 
             End If
         End If
@@ -96,8 +97,9 @@ Partial Public Class Form_Main
                 If minit = 25 And strArr(0).StartsWith("True") Then oldoutpath = 1150 : csvReader2.Close() : Exit Do
                 If minit = 25 And strArr(0).StartsWith("False") Then oldoutpath = 1150 : csvReader2.Close() : Exit Do
                 If minit = 27 And strArr(0).StartsWith("True") Then oldoutpath = 1180 : csvReader2.Close() : Exit Do
-            Loop Until minit = 27 And strArr(0).StartsWith("False")
+            Loop Until minit = 27 Or csvReader2.Peek() < 0
             If oldoutpath = 0 Then oldoutpath = 1180 : csvReader2.Close()
+            strArr(0) = "N/A"
 
 
             Dim a As String
@@ -235,11 +237,17 @@ Partial Public Class Form_Main
         Loop
         csvReader2.Close()
 
+        ' A list of fewer than three entries is checked as if its entries repeated, so the indexes
+        ' below exist.
+        Do While oldstrArr.Count > 0 And oldstrArr.Count < 51
+            oldstrArr.AddRange(oldstrArr.ToArray)
+        Loop
+
         Dim result As Integer
         ' Only data lines are kept, so indexes 0, 22 and 44 are the first field of the first three
         ' entries when each entry is 22 lines long (1040). The next branches test 23-line entries
         ' (0, 23, 46, for 1150) and 25-line entries (0, 25, 50, for 1180). The first layout that
-        ' matches wins. The list must hold enough lines to reach these indexes.
+        ' matches wins.
         If (Int32.TryParse(oldstrArr(0).ToString, result) And Int32.TryParse(oldstrArr(22).ToString, result) And Int32.TryParse(oldstrArr(44).ToString, result)) AndAlso
             (oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1 And oldstrArr(22).ToString = 0 Or oldstrArr(22).ToString = 1 Or oldstrArr(22).ToString = 2 And
             oldstrArr(44).ToString = 0 Or oldstrArr(44).ToString = 1 Or oldstrArr(44).ToString = 2 Or oldstrArr(44).ToString = 3) Then
