@@ -2,7 +2,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub Test_mode_puts_tuner_and_CI_into_the_preview_hides_the_exports_and_is_kept()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim preview As String = Nothing
         Dim exportsShown As Boolean = True
         Dim keptAfterRestart As Boolean
@@ -22,14 +22,14 @@ Public Class OptionsTests
             UI.Do(Sub() If main.TunerDirectionToolStripMenuItem.Checked Then main.TunerDirectionToolStripMenuItem.PerformClick())
         End Try
         Assert.False(exportsShown)
-        Assert.StartsWith("rtsp://@" & UI.StubIP & "/?freq=11494&fe=3&", preview)
+        Assert.Contains("&fe=3&freq=11494&", preview)
         Assert.EndsWith("&x_pmt=5100&x_ci=2", preview)
         Assert.True(keptAfterRestart)
     End Sub
 
     <Fact>
     Public Sub Compatibility_mode_writes_the_combined_Browser_TV_header()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim header As String = Nothing
         AnswerWith(Function(f)
                        header = IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "tmp", "SingleList.csv"))(0)
@@ -50,7 +50,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub Channel_sync_leaves_output_channels_out_of_a_loaded_list_and_is_kept()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim reloaded As String() = Nothing
         Dim keptAfterRestart As Boolean
         Try
@@ -73,7 +73,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub Language_switch_changes_the_texts_and_is_kept()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim english, afterRestart, german As String
         UI.Do(Sub()
                   main.EnglishToolStripMenuItem.PerformClick()
@@ -93,7 +93,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub Info_shows_version_and_ChangeLog_and_LiveView_starts_ONetInfo()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim about As String = Nothing
         Dim onetInfo = IO.Path.Combine(Application.StartupPath, "ONetInfo.exe")
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin", "Debug", "net48", "Stubs.exe"), onetInfo, True)

@@ -11,16 +11,9 @@ Friend Module ProjectSteps
         "2 0 Phoenix 1 0 0 0 11494 h 22000 0 5122 5121 5120 5121 0 0 10302 1019 0 1 0 1 0 0 0 0 0 0 1 0",
         "3 0 ZDF 1 0 0 0 11953 h 27500 0 110 110 100 110 0 130 28006 1079 0 1 0 0 0 0 0 0 0 0 2 0"}
 
-    ' UI remembers each window it answered, but file dialogs and default-instance dialogs come
-    ' back as the same window; forgetting it lets the next showing be answered too.
+    ' UI skips each window it has answered until it sees it hidden, but a file dialog or a default
+    ' instance shown again at once is the same window; forgetting it lets that showing be answered.
     Private ReadOnly Handled As HashSet(Of Form) = CType(GetType(UI).GetField("handled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), HashSet(Of Form))
-
-    ''' <summary>Starts the program afresh; module state a new process would not keep is reset.</summary>
-    Function Start() As WindowsApplication1.Form_Main
-        Dim main = UI.StartProgram()
-        UI.Do(Sub() WindowsApplication1.Module1.AskForSaveChanges = False)
-        Return main
-    End Function
 
     ''' <summary>Starts the program again with the settings it saved, the update server kept off.</summary>
     Function Restart() As WindowsApplication1.Form_Main
@@ -107,7 +100,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub SingleCast_project_is_saved_and_loaded_back_to_the_same_list()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim file = IO.Path.Combine(NewFolder(), "list.sco")
         Dim before, emptied, after As List(Of String)
         Dim left As String() = Nothing
@@ -132,56 +125,38 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub MultiCast_project_is_saved_and_loaded_back_to_the_same_groups()
-        Dim main = Start()
-        Dim file = IO.Path.Combine(NewFolder(), "list.mco")
-        Dim before, emptied, after As List(Of String)
-        UI.Do(Sub()
-                  OpenTwoTransponders(main)
-                  main.CheckBox1.Checked = True
-                  Add(main, "Das Erste", "Phoenix", "ZDF")
-                  before = Rows(main)
-                  AnswerFile(file)
-                  main.ListeSpeichernToolStripMenuItem.PerformClick()
-                  main.NeueSortierungToolStripMenuItem.PerformClick()
-                  emptied = Rows(main)
-                  AnswerFile(file)
-                  main.ListeLadenToolStripMenuItem.PerformClick()
-                  after = Rows(main)
-              End Sub)
-        Assert.Equal({"Transponder 11494 | H", "Transponder 11953 | H"}, before.Where(Function(l) l.StartsWith("Transponder")))
-        Assert.Empty(emptied)
-        Assert.Equal(before, after)
-    End Sub
-
-    <Fact>
-    Public Sub MultiCast_project_has_a_header_line_per_group_and_25_lines_per_channel()
-        ' A first group of one channel puts the next group's header at line 27, where the loader
-        ' probes for the layout.
-        Dim main = Start()
-        Dim file = IO.Path.Combine(NewFolder(), "list.mco")
-        Dim before, after As List(Of String)
-        UI.Do(Sub()
-                  OpenTwoTransponders(main)
-                  main.CheckBox1.Checked = True
-                  Add(main, "ZDF", "Das Erste", "Phoenix")
-                  before = Rows(main)
-                  AnswerFile(file)
-                  main.ListeSpeichernToolStripMenuItem.PerformClick()
-                  AnswerFile(file)
-                  main.ListeLadenToolStripMenuItem.PerformClick()
-                  after = Rows(main)
-              End Sub)
-        Dim lines = IO.File.ReadAllLines(file)
-        Assert.Equal(1 + 25 + 1 + 50, lines.Length)
-        Assert.Equal("False,Transponder 11953 | H", lines(0))
-        Assert.Equal("ZDF", lines(2))
-        Assert.Equal("False,Transponder 11494 | H", lines(26))
-        Assert.Equal(before, after)
+        ' The loader probes line 27 for the layout: a data line when the first group holds two
+        ' channels, the next group's header when it holds one.
+        For Each order In {({"Das Erste", "Phoenix", "ZDF"}), ({"ZDF", "Das Erste", "Phoenix"})}
+            Dim main = UI.StartProgram()
+            Dim file = IO.Path.Combine(NewFolder(), "list.mco")
+            Dim before, emptied, after As List(Of String)
+            UI.Do(Sub()
+                      OpenTwoTransponders(main)
+                      main.CheckBox1.Checked = True
+                      Add(main, order)
+                      before = Rows(main)
+                      AnswerFile(file)
+                      main.ListeSpeichernToolStripMenuItem.PerformClick()
+                      main.NeueSortierungToolStripMenuItem.PerformClick()
+                      emptied = Rows(main)
+                      AnswerFile(file)
+                      main.ListeLadenToolStripMenuItem.PerformClick()
+                      after = Rows(main)
+                  End Sub)
+            ' A "False,<group>" line per group, then one line per column of each channel.
+            Dim lines = IO.File.ReadAllLines(file)
+            Assert.Equal(2 + 3 * 25, lines.Length)
+            Assert.Equal("False," & before(0), lines(0))
+            Assert.Equal(before(1).Split("|"c), lines.Skip(1).Take(25))
+            Assert.Empty(emptied)
+            Assert.Equal(before, after)
+        Next
     End Sub
 
     <Fact>
     Public Sub SingleCast_projects_of_older_layouts_are_converted_on_load_and_others_refused()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim folder = NewFolder()
         Dim saved = IO.Path.Combine(folder, "list.sco")
         AnswerFile(saved)
@@ -223,7 +198,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub Multiple_lists_are_saved_in_one_project_and_loaded_back()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim file = IO.Path.Combine(NewFolder(), "lists.sco")
         UI.Do(Sub()
                   main.ComboBox1.SelectedIndex = 0
@@ -244,9 +219,9 @@ Public Class ProjectTests
         Dim lines = IO.File.ReadAllLines(file)
         Assert.Equal("MultiList = True", lines(0))
         Assert.Equal(1 + 2 + 3 * 25, lines.Length)
-        Assert.Equal({"Radio.sco", "Sport.sco"}, lines.Where(Function(l) l.EndsWith(".sco")).OrderBy(Function(l) l))
+        Assert.Equal({"Radio.sco", "Sport.sco"}, lines.Where(Function(l) l.EndsWith(".sco")).Select(Function(l) IO.Path.GetFileName(l)).OrderBy(Function(l) l))
 
-        main = Start()
+        main = UI.StartProgram()
         Dim lists As String() = Nothing
         Dim sport, radio As String()
         AnswerFile(file)
@@ -266,7 +241,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub Exit_with_unsaved_changes_asks_to_save_then_shows_Form7()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim file = IO.Path.Combine(NewFolder(), "exit.sco")
         Dim form7Text As String = Nothing
         Dim mainVisible As Boolean
@@ -298,7 +273,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub Exit_question_cancelled_keeps_the_program_and_with_NoCom_ends_it_without_Form7()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         Dim cancelled, closed, form7Shown As Boolean
         UI.Answer(DialogResult.Cancel, DialogResult.No)
         UI.Do(Sub()
@@ -317,7 +292,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub IP_and_Device_ID_are_kept_across_a_restart()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         UI.Do(Sub()
                   main.TextBox2.Text = ""
                   main.TextBox2.Text = UI.StubIP
@@ -339,7 +314,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub IP_with_an_octet_over_255_or_without_four_parts_is_refused()
-        Dim main = Start()
+        Dim main = UI.StartProgram()
         For octet = 0 To 3
             Dim parts = UI.StubIP.Split("."c)
             parts(octet) = "256"

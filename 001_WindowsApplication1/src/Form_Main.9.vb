@@ -525,12 +525,11 @@ Partial Public Class Form_Main
             For Each item As ListViewItem In ListView1.Items
 
                 ' Matches frequency, name against ListView3 column 1, FEC, and satellite position
-                ' against ListView3 column 16. ToString of a subitem wraps its text in the same
-                ' fixed form, so equal strings mean equal texts.
-                If item.SubItems.Item(3).ToString = ItemX.SubItems.Item(3).ToString _
-                And item.SubItems.Item(0).ToString = ItemX.SubItems.Item(1).ToString _
-                And item.SubItems.Item(8).ToString = ItemX.SubItems.Item(8).ToString _
-                And item.SubItems.Item(14).ToString = ItemX.SubItems.Item(16).ToString Then
+                ' against ListView3 column 16, by their texts.
+                If item.SubItems.Item(3).Text = ItemX.SubItems.Item(3).Text _
+                And item.SubItems.Item(0).Text = ItemX.SubItems.Item(1).Text _
+                And item.SubItems.Item(8).Text = ItemX.SubItems.Item(8).Text _
+                And item.SubItems.Item(14).Text = ItemX.SubItems.Item(16).Text Then
 
                     ' The ListView4 row is removed first because after item.Remove() its Index is
                     ' -1. Both lists must hold matching rows at the same index. Exit For stops
