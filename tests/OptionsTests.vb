@@ -31,10 +31,10 @@ Public Class OptionsTests
     Public Sub Compatibility_mode_writes_the_combined_Browser_TV_header()
         Dim main = UI.StartProgram()
         Dim header As String = Nothing
-        AnswerWith(Function(f)
-                       header = IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "tmp", "SingleList.csv"))(0)
-                       Return DialogResult.Cancel
-                   End Function)
+        UI.Answers.Enqueue(Function(f)
+                               header = IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "tmp", "SingleList.csv"))(0)
+                               Return DialogResult.Cancel
+                           End Function)
         Try
             UI.Do(Sub()
                       main.ComboBox1.SelectedIndex = 0
@@ -98,10 +98,10 @@ Public Class OptionsTests
         Dim onetInfo = IO.Path.Combine(Application.StartupPath, "ONetInfo.exe")
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "bin", "Debug", "net48", "Stubs.exe"), onetInfo, True)
         IO.File.Delete(onetInfo & ".log")
-        AnswerWith(Function(f)
-                       about = CType(f, WindowsApplication1.AboutBox1).Label2.Text
-                       Return DialogResult.OK
-                   End Function)
+        UI.Answers.Enqueue(Function(f)
+                               about = CType(f, WindowsApplication1.AboutBox1).Label2.Text
+                               Return DialogResult.OK
+                           End Function)
         UI.Do(Sub()
                   main.AboutToolStripMenuItem1.PerformClick()
                   main.ChangeLogToolStripMenuItem1.PerformClick()

@@ -11,47 +11,22 @@ Friend Module ProjectSteps
         "2 0 Phoenix 1 0 0 0 11494 h 22000 0 5122 5121 5120 5121 0 0 10302 1019 0 1 0 1 0 0 0 0 0 0 1 0",
         "3 0 ZDF 1 0 0 0 11953 h 27500 0 110 110 100 110 0 130 28006 1079 0 1 0 0 0 0 0 0 0 0 2 0"}
 
-    ' UI skips each window it has answered until it sees it hidden, but a file dialog or a default
-    ' instance shown again at once is the same window; forgetting it lets that showing be answered.
-    Private ReadOnly Handled As HashSet(Of Form) = CType(GetType(UI).GetField("handled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), HashSet(Of Form))
-
     ''' <summary>Starts the program again with the settings it saved, the update server kept off.</summary>
     Function Restart() As WindowsApplication1.Form_Main
-        Dim main As WindowsApplication1.Form_Main = Nothing
-        UI.Do(Sub()
-                  Dim settings = WindowsApplication1.My.MySettings.Default
-                  settings.Reload()
-                  settings.UpdateServerPing = "0.0.0.0"
-                  settings.UpdateServer = UI.StubIP & ":8080"
-                  WindowsApplication1.My.MyProject.Forms.Form_Main = Nothing
-                  main = WindowsApplication1.My.MyProject.Forms.Form_Main
-                  main.Show()
-              End Sub)
-        Return main
+        Return UI.StartProgram(keepSettings:=True)
     End Function
-
-    Sub AnswerWith(ByVal answer As Func(Of Form, DialogResult))
-        UI.Answers.Enqueue(Function(f)
-                               Handled.Remove(f)
-                               Return answer(f)
-                           End Function)
-    End Sub
 
     ''' <summary>Answers the next file dialog by typing the path and pressing Save or Open.</summary>
     Sub AnswerFile(ByVal path As String)
-        AnswerWith(Function(f)
-                       f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                       f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                       Return DialogResult.None
-                   End Function)
+        UI.Answers.Enqueue(UI.PickFile(path))
     End Sub
 
     ''' <summary>Answers the next Dialog7 (name of a list) with the name.</summary>
     Sub AnswerListName(ByVal name As String)
-        AnswerWith(Function(f)
-                       CType(f, WindowsApplication1.Dialog7).TextBox1.Text = name
-                       Return DialogResult.OK
-                   End Function)
+        UI.Answers.Enqueue(Function(f)
+                               CType(f, WindowsApplication1.Dialog7).TextBox1.Text = name
+                               Return DialogResult.OK
+                           End Function)
     End Sub
 
     ''' <summary>A new empty folder for the files a test saves.</summary>

@@ -64,9 +64,9 @@ Public Class UI
     ''' Starts the program afresh as it starts itself. With the update stand-in its ping and
     ''' questions go there; without, the ping fails at once (0.0.0.0 answers nobody) and the
     ''' program says the update server does not answer. The answers given are queued for the
-    ''' start's own windows.
+    ''' start's own windows. A restart (keepSettings) starts with the settings the program saved.
     ''' </summary>
-    Public Shared Function StartProgram(Optional ByVal withUpdateServer As Boolean = False, Optional ByVal startAnswers As IEnumerable(Of Func(Of Form, DialogResult)) = Nothing) As WindowsApplication1.Form_Main
+    Public Shared Function StartProgram(Optional ByVal withUpdateServer As Boolean = False, Optional ByVal startAnswers As IEnumerable(Of Func(Of Form, DialogResult)) = Nothing, Optional ByVal keepSettings As Boolean = False) As WindowsApplication1.Form_Main
         Dim main As WindowsApplication1.Form_Main = Nothing
         [Do](Sub()
                  Seen.Clear()
@@ -77,12 +77,16 @@ Public Class UI
                      Next
                  End If
                  Dim settings = WindowsApplication1.My.MySettings.Default
-                 settings.FirstRun = False
-                 settings.NoCom = True
-                 settings.language = "Deutsch"
-                 settings.Testmode = False
-                 settings.ChannelSync = False
-                 settings.ONET_IP = StubIP
+                 If keepSettings Then
+                     settings.Reload()
+                 Else
+                     settings.FirstRun = False
+                     settings.NoCom = True
+                     settings.language = "Deutsch"
+                     settings.Testmode = False
+                     settings.ChannelSync = False
+                     settings.ONET_IP = StubIP
+                 End If
                  settings.UpdateServerPing = If(withUpdateServer, StubIP, "0.0.0.0")
                  settings.UpdateServer = StubIP & ":8080"
                  ' A fresh process starts with these; the test host keeps the module's state.
