@@ -119,6 +119,7 @@ Partial Public Class Form_Main
             ' row's group into the next one.
             sender = ""
             CiPmt = ""
+            Ci2 = ""
 
             'CI 1 - Add Pmid to Link
 
