@@ -1,6 +1,3 @@
-' The tests share one UI thread and one program: they run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' J19 (multicast list to the receiver), J28 (static IP) and J34 (receiver library calls), run
 ''' against the receiver stand-in at UI.StubIP with its files under UI.StubFolder/receiver.
@@ -31,33 +28,20 @@ Public Class ReceiverTests
 
     ''' <summary>Button16, then the Dialog4 button the user clicks; a save dialog gets the given file name.</summary>
     Private Shared Sub Export(ByVal main As WindowsApplication1.Form_Main, ByVal choice As Func(Of WindowsApplication1.Dialog4, Button), ByVal file As String)
-        ForgetClosedWindows()
+        ' UI forgets a window it answered once a tick finds it closed; Dialog4, the save dialog and
+        ' Form_StaticIP are shown again as the same window.
+        Threading.Thread.Sleep(300)
         UI.Answers.Enqueue(Function(f)
                                choice(DirectCast(f, WindowsApplication1.Dialog4)).PerformClick()
                                Return DialogResult.None
                            End Function)
         If file IsNot Nothing Then UI.Answers.Enqueue(Function(f)
-                                                          Dim name = Controls(f).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".csv") AndAlso Not c.Text.Contains("*"))
-                                                          name.Text = file
-                                                          Controls(f).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                                          f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                                                          f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
                                                           Return DialogResult.None
                                                       End Function)
         UI.Do(Sub() main.Button16.PerformClick())
     End Sub
-
-    ''' <summary>
-    ''' Lets UI answer again a window the program keeps and shows anew (Dialog4, the save dialog,
-    ''' Form_StaticIP): UI.vb remembers every window it has answered, closed or not.
-    ''' </summary>
-    Private Shared Sub ForgetClosedWindows()
-        Dim handled = CType(GetType(UI).GetField("handled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), HashSet(Of Form))
-        UI.Do(Sub() handled.RemoveWhere(Function(f) Not f.Visible))
-    End Sub
-
-    ''' <summary>A window's controls and theirs, all levels.</summary>
-    Private Shared Function Controls(ByVal parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
-    End Function
 
     <Fact>
     Public Sub J19_each_choice_of_Dialog4_saves_or_uploads_the_multicast_list()
@@ -136,7 +120,9 @@ Public Class ReceiverTests
     ''' that follow.
     ''' </summary>
     Private Shared Sub StaticIP(ByVal main As WindowsApplication1.Form_Main, ByVal fields() As String, ByVal setIt As Boolean, ByVal ParamArray answers() As DialogResult)
-        ForgetClosedWindows()
+        ' UI forgets a window it answered once a tick finds it closed; Dialog4, the save dialog and
+        ' Form_StaticIP are shown again as the same window.
+        Threading.Thread.Sleep(300)
         UI.Answers.Enqueue(Function(f)
                                Dim form = DirectCast(f, WindowsApplication1.Form_StaticIP)
                                form.BeginInvoke(Sub()
@@ -193,7 +179,7 @@ Public Class ReceiverTests
         UI.Do(Sub()
                   OctopusNET.Firmware.SetDefaultDownloadserver(UI.StubIP)
                   Dim window = Application.OpenForms.Cast(Of Form).Last(Function(f) f.GetType().Name = "Form1")
-                  log = Controls(window).OfType(Of RichTextBox).Single().Text
+                  log = window.Controls.OfType(Of RichTextBox).Single().Text
                   window.Close()
               End Sub)
         Assert.Equal("local userver = ""download.digital-devices.de/download/linux""", IO.File.ReadAllLines(script)(22))
