@@ -54,9 +54,10 @@ Public Class ReceiverTests
         If IO.Directory.Exists(uploads) Then IO.Directory.Delete(uploads, True)
 
         Export(main, Function(d) d.Save, IO.Path.Combine(folder, "save.csv"))
-        Dim saved = IO.File.ReadAllLines(IO.Path.Combine(folder, "save.csv"))
-        Assert.Equal("TITLE,REQUEST,PIDS,LANPORTS", saved(0))
-        Assert.Equal(3, saved.Length)
+        Assert.Equal({"TITLE,REQUEST,PIDS,LANPORTS",
+                      """Das Erste"",""?src=1&freq=11494&msys=dvbs2&sr=22000&pol=h"",""P0:5100:5101:5104:5101:5102"",""""",
+                      """ZDF"",""?src=1&freq=11953&msys=dvbs&sr=27500&pol=h"",""P0:100:110:130:110:110"","""""},
+                     IO.File.ReadAllLines(IO.Path.Combine(folder, "save.csv")))
         Assert.False(IO.Directory.Exists(uploads))
 
         Export(main, Function(d) d.Save_and_Upload, IO.Path.Combine(folder, "both.csv"))
