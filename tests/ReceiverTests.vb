@@ -28,18 +28,11 @@ Public Class ReceiverTests
 
     ''' <summary>Button16, then the Dialog4 button the user clicks; a save dialog gets the given file name.</summary>
     Private Shared Sub Export(ByVal main As WindowsApplication1.Form_Main, ByVal choice As Func(Of WindowsApplication1.Dialog4, Button), ByVal file As String)
-        ' UI forgets a window it answered once a tick finds it closed; Dialog4, the save dialog and
-        ' Form_StaticIP are shown again as the same window.
-        Threading.Thread.Sleep(300)
         UI.Answers.Enqueue(Function(f)
                                choice(DirectCast(f, WindowsApplication1.Dialog4)).PerformClick()
                                Return DialogResult.None
                            End Function)
-        If file IsNot Nothing Then UI.Answers.Enqueue(Function(f)
-                                                          f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-                                                          f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                                                          Return DialogResult.None
-                                                      End Function)
+        If file IsNot Nothing Then UI.Answers.Enqueue(UI.PickFile(file))
         UI.Do(Sub() main.Button16.PerformClick())
     End Sub
 
@@ -121,9 +114,6 @@ Public Class ReceiverTests
     ''' that follow.
     ''' </summary>
     Private Shared Sub StaticIP(ByVal main As WindowsApplication1.Form_Main, ByVal fields() As String, ByVal setIt As Boolean, ByVal ParamArray answers() As DialogResult)
-        ' UI forgets a window it answered once a tick finds it closed; Dialog4, the save dialog and
-        ' Form_StaticIP are shown again as the same window.
-        Threading.Thread.Sleep(300)
         UI.Answers.Enqueue(Function(f)
                                Dim form = DirectCast(f, WindowsApplication1.Form_StaticIP)
                                form.BeginInvoke(Sub()
