@@ -23,17 +23,7 @@ Public Class ChannelListTests
     Private Shared Function WriteList() As String
         Dim path As String = IO.Path.Combine(UI.StubFolder, "Gemischt.csv")
         IO.Directory.CreateDirectory(UI.StubFolder)
-        Dim lines As New List(Of String) From {"root" & String.Concat(Enumerable.Repeat(vbTab & "0", 30))}
-        For i = 0 To Channels.Length - 1
-            Dim c() As String = Channels(i).Split("|"c)
-            Dim f(30) As String
-            For k = 0 To 30 : f(k) = "0" : Next
-            f(0) = CStr(i + 1) : f(2) = c(0) : f(3) = c(1) : f(7) = c(2) : f(8) = c(3) : f(9) = c(4)
-            f(11) = c(5) : f(12) = c(6) : f(13) = c(7) : f(14) = c(8) : f(16) = c(9) : f(17) = c(10)
-            f(18) = c(11) : f(19) = c(12) : f(20) = c(13) : f(22) = c(14) : f(29) = CStr(i) : f(30) = c(15)
-            lines.Add(String.Join(vbTab, f))
-        Next
-        IO.File.WriteAllText(path, String.Join(vbCrLf, lines) & vbCrLf, Text.Encoding.GetEncoding(1252))
+        UI.WriteTransponderList(path, Channels)
         Return path
     End Function
 

@@ -19,23 +19,14 @@ Public Class OutputListTests
     ''' <summary>Starts the program, opens the list as a recent file and sets the mode.</summary>
     Private Shared Function Start(ByVal multicast As Boolean) As WindowsApplication1.Form_Main
         Dim path As String = Application.StartupPath & "\TPLists\Ausgabe.csv"
-        Dim lines As New List(Of String) From {"root" & String.Concat(Enumerable.Repeat(vbTab & "0", 30))}
         Dim all = Channels.ToList()
         For k As Integer = 1 To 10
             all.Add(String.Format("Kanal {0:00}|1|12603|v|22000|{0}2|{0}1|{0}0|{0}1|0|{0}|1051|{1}|1|0|0", k, If(k <= 2, 1, 0)))
         Next
         all.Add("Zeta T2|2|522000|2|0|802|801|800|801|0|30001|3001|0|8468|1|1")
-        For i As Integer = 0 To all.Count - 1
-            Dim c = all(i).Split("|"c)
-            Dim f = Enumerable.Repeat("0", 31).ToArray()
-            f(0) = CStr(i + 1) : f(2) = c(0) : f(3) = c(1) : f(7) = c(2) : f(8) = c(3) : f(9) = c(4)
-            f(11) = c(5) : f(12) = c(6) : f(13) = c(7) : f(14) = c(8) : f(16) = c(9) : f(17) = c(10)
-            f(18) = c(11) : f(19) = c(12) : f(20) = c(13) : f(22) = c(14) : f(29) = CStr(i) : f(30) = c(15)
-            lines.Add(String.Join(vbTab, f))
-        Next
         ' The first UI call makes the program's folder afresh, so the list is written after it.
         UI.Do(Sub() WindowsApplication1.My.MySettings.Default.LastOpenDocument1 = path)
-        IO.File.WriteAllText(path.Replace("\", IO.Path.DirectorySeparatorChar), String.Join(vbCrLf, lines) & vbCrLf, Text.Encoding.GetEncoding(1252))
+        UI.WriteTransponderList(path.Replace("\", IO.Path.DirectorySeparatorChar), all)
         Dim main = UI.StartProgram()
         UI.Do(Sub()
                   main.LastOpenDocument1ToolStripMenuItem.PerformClick()

@@ -101,6 +101,24 @@ Public Class UI
         Return main
     End Function
 
+    ''' <summary>
+    ''' Writes a transponder list (JOBS.md layout, Windows-1252, CRLF) from rows
+    ''' "name|delivery|frequency|polarisation, QAM or bandwidth code|symbol rate|audio|video|PMT|PCR|
+    ''' teletext|service id|TSID|CA flag|ONID|second generation|PLP".
+    ''' </summary>
+    Public Shared Sub WriteTransponderList(ByVal path As String, ByVal rows As IList(Of String))
+        Dim lines As New List(Of String) From {"root" & String.Concat(Enumerable.Repeat(vbTab & "0", 30))}
+        For i As Integer = 0 To rows.Count - 1
+            Dim c = rows(i).Split("|"c)
+            Dim f = Enumerable.Repeat("0", 31).ToArray()
+            f(0) = CStr(i + 1) : f(2) = c(0) : f(3) = c(1) : f(7) = c(2) : f(8) = c(3) : f(9) = c(4)
+            f(11) = c(5) : f(12) = c(6) : f(13) = c(7) : f(14) = c(8) : f(16) = c(9) : f(17) = c(10)
+            f(18) = c(11) : f(19) = c(12) : f(20) = c(13) : f(22) = c(14) : f(29) = CStr(i) : f(30) = c(15)
+            lines.Add(String.Join(vbTab, f))
+        Next
+        IO.File.WriteAllText(path, String.Join(vbCrLf, lines) & vbCrLf, Text.Encoding.GetEncoding(1252))
+    End Sub
+
     ''' <summary>Answers a file dialog (a modal form under Mono) by typing the path and clicking Open or Save.</summary>
     Public Shared Function PickFile(ByVal path As String) As Func(Of Form, DialogResult)
         Return Function(f)
