@@ -29,6 +29,18 @@ Public Class PackageTests
               End Sub)
     End Sub
 
+    ''' <summary>Multiple-list mode with "Liste A" (Das Erste) and, selected, "Liste B" (ZDF, Bayern 3), named through Dialog7.</summary>
+    Private Shared Function StartWithTwoLists() As WindowsApplication1.Form_Main
+        Dim main = StartWithSatellite()
+        UI.Answers.Enqueue(Named("Liste A"))
+        UI.Do(Sub() main.CheckBox7.Checked = True)
+        AddChannels(main, "Das Erste")
+        UI.Answers.Enqueue(Named("Liste B"))
+        UI.Do(Sub() main.Button24.PerformClick())
+        AddChannels(main, "ZDF", "Bayern 3")
+        Return main
+    End Function
+
     ''' <summary>Answers a Dialog7 with the list name.</summary>
     Private Shared Function Named(ByVal name As String) As Func(Of Form, DialogResult)
         Return Function(f)
@@ -138,13 +150,7 @@ Public Class PackageTests
     ''' <summary>Multiple-list mode: two lists named through Dialog7 are both in the one package.</summary>
     <Fact>
     Public Sub Two_named_lists_are_in_one_package()
-        Dim main = StartWithSatellite()
-        UI.Answers.Enqueue(Named("Liste A"))
-        UI.Do(Sub() main.CheckBox7.Checked = True)
-        AddChannels(main, "Das Erste")
-        UI.Answers.Enqueue(Named("Liste B"))
-        UI.Do(Sub() main.Button24.PerformClick())
-        AddChannels(main, "ZDF", "Bayern 3")
+        Dim main = StartWithTwoLists()
         Dim zipPath = IO.Path.Combine(Folder, "lists.zip")
         PackCurrentList(main, "Create", zipPath)
 
@@ -154,6 +160,41 @@ Public Class PackageTests
         Assert.DoesNotContain("""ZDF""", entries("1/Liste A.csv"))
         Assert.Contains("""ZDF""", entries("1/Liste B.csv"))
         Assert.Contains("""Bayern 3""", entries("1/Liste B.csv"))
+        UI.Answer(DialogResult.Yes)
+        UI.Do(Sub() main.CheckBox7.Checked = False)
+    End Sub
+
+    ''' <summary>A list opened from a file (and again from the recent files) is named by the file's name alone.</summary>
+    <Fact>
+    Public Sub Opened_list_is_named_by_its_file_name()
+        Dim main = StartWithSatellite()
+        Dim listPath = IO.Path.Combine(Folder, "meine_liste.csv")
+        UI.WriteTransponderList(listPath, {"Alpha HD|1|11494|h|22000|5102|5101|5100|5101|5104|10301|1019|0|1|1|0"})
+        UI.Answers.Enqueue(UI.PickFile(listPath))
+        For Each menu In {main.ÖffneTransponderlisteAusDateiToolStripMenuItem, main.LastOpenDocument1ToolStripMenuItem}
+            UI.Do(Sub() menu.PerformClick())
+            UI.Do(Sub() Assert.Equal("1 - meine_liste", main.ListView1.Items(0).SubItems(2).Text))
+        Next
+        AddChannels(main, "Alpha HD")
+        Dim zipPath = IO.Path.Combine(Folder, "opened.zip")
+        PackCurrentList(main, "Create", zipPath)
+
+        Assert.Equal({"1/meine_liste.csv"}, ReadZip(zipPath).Keys)
+    End Sub
+
+    ''' <summary>Button23 deletes the selected list of the multiple-list set and loads the first remaining one.</summary>
+    <Fact>
+    Public Sub Deleting_a_list_loads_the_remaining_one()
+        Dim main = StartWithTwoLists()
+        UI.Do(Sub() main.Button23.PerformClick())
+
+        Dim tmp = IO.Path.Combine(Application.StartupPath, "tmp")
+        Assert.False(IO.File.Exists(IO.Path.Combine(tmp, "Liste B.csv")) Or IO.File.Exists(IO.Path.Combine(tmp, "Liste B.sco")))
+        UI.Do(Sub()
+                  Assert.False(main.IsDisposed)
+                  Assert.Equal({"Liste A"}, main.ComboBox4.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+                  Assert.Equal({"Das Erste"}, main.ListView3.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+              End Sub)
         UI.Answer(DialogResult.Yes)
         UI.Do(Sub() main.CheckBox7.Checked = False)
     End Sub

@@ -194,7 +194,7 @@ Public Class ProjectTests
         Dim lines = IO.File.ReadAllLines(file)
         Assert.Equal("MultiList = True", lines(0))
         Assert.Equal(1 + 2 + 3 * 25, lines.Length)
-        Assert.Equal({"Radio.sco", "Sport.sco"}, lines.Where(Function(l) l.EndsWith(".sco")).Select(Function(l) IO.Path.GetFileName(l)).OrderBy(Function(l) l))
+        Assert.Equal({"Radio.sco", "Sport.sco"}, lines.Where(Function(l) l.EndsWith(".sco")).OrderBy(Function(l) l))
 
         main = UI.StartProgram()
         Dim lists As String() = Nothing

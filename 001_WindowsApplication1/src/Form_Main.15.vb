@@ -51,7 +51,7 @@ Partial Public Class Form_Main
                 For Each Datei As String In Dateien
                     Dim strArr() As String
                     Dim JustFilename As String
-                    strArr = Datei.Split("\")
+                    strArr = Datei.Split("\"c, "/"c)
                     JustFilename = strArr(strArr.GetUpperBound(0))
                     ' Only ".sco" files are packed. The ".csv" written just above and a file named
                     ' only ".sco" are skipped.

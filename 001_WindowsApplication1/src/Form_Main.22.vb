@@ -69,7 +69,9 @@ Partial Public Class Form_Main
             File.Delete(Application.StartupPath & "\tmp\" & ComboBox4.SelectedItem.ToString & ".sco")
             File.Delete(Application.StartupPath & "\tmp\" & ComboBox4.SelectedItem.ToString & ".csv")
 
+            RemoveHandler ComboBox4.SelectedIndexChanged, AddressOf ComboBox4_SelectedIndexChanged
             ComboBox4.Items.Remove(ComboBox4.SelectedItem)
+            AddHandler ComboBox4.SelectedIndexChanged, AddressOf ComboBox4_SelectedIndexChanged
 
             AllListClear()
 
@@ -214,7 +216,7 @@ Partial Public Class Form_Main
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
-            Dim s() As String = sPath.Split("\")
+            Dim s() As String = sPath.Split("\"c, "/"c)
 
             Dim FoundItem As String = s(s.GetUpperBound(0))
 
@@ -243,7 +245,7 @@ Partial Public Class Form_Main
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
-            Dim s() As String = sPath.Split("\")
+            Dim s() As String = sPath.Split("\"c, "/"c)
 
             Dim FoundItem As String = s(s.GetUpperBound(0))
 
@@ -271,7 +273,7 @@ Partial Public Class Form_Main
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
-            Dim s() As String = sPath.Split("\")
+            Dim s() As String = sPath.Split("\"c, "/"c)
 
             Dim FoundItem As String = s(s.GetUpperBound(0))
 
@@ -298,7 +300,7 @@ Partial Public Class Form_Main
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
-            Dim s() As String = sPath.Split("\")
+            Dim s() As String = sPath.Split("\"c, "/"c)
 
             Dim FoundItem As String = s(s.GetUpperBound(0))
 

@@ -367,9 +367,9 @@ Partial Public Class Form_Main
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
-            ' The file name is the text after the last "\", e.g. "C:\lists\cable.csv" gives
+            ' The file name is the text after the last "\" or "/", e.g. "C:\lists\cable.csv" gives
             ' "cable.csv".
-            Dim result() As String = myfile.Split("\")
+            Dim result() As String = myfile.Split("\"c, "/"c)
             Dim orgfilename As String = result.GetValue(result.GetUpperBound(0))
 
             ' This match is case-sensitive, so ".CSV" stays in the name. Replace removes every

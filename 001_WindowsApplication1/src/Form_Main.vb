@@ -343,6 +343,7 @@ Partial Public Class Form_Main
             Form5.Close()
 
             MessageBox.Show(vbNewLine & ex.Message & vbNewLine & vbNewLine & "Zum Fortfahren benötigen Sie eine aktive Internetverbindung ! Das Programm wird beendet...", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            End
 
         End Try
     End Sub

@@ -173,6 +173,7 @@ Public Class Form_OldVersion
 
             Form5.Close()
             MessageBox.Show(vbNewLine & ex.Message & vbNewLine & vbNewLine & "Zum Fortfahren benötigen Sie eine aktive Internetverbindung ! Das Programm wird beendet...", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            End
 
 
         End Try
