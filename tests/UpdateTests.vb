@@ -118,4 +118,38 @@ Public Class UpdateTests
         Assert.Equal(setup, IO.File.ReadAllBytes(dir & "/again/data.bin"))
     End Sub
 
+    <Fact>
+    Public Sub J2_a_listed_file_the_server_lacks_is_reported_and_the_update_kept_for_the_next_start()
+        Serve("download/tools/onetcast/latestTPUpdateServer.txt", "0002")
+        Serve("download/tools/onetcast/0002/filelist.txt", "Neu.csv" & vbLf)
+        Start(Reply(DialogResult.Yes))
+        Assert.Contains(UI.Seen, Function(s) s.StartsWith("Download abgebrochen...: Beim herunterladen des Updates ist ein Fehler aufgetreten"))
+        Assert.DoesNotContain(UI.Seen, Function(s) s.StartsWith("Download beendet..."))
+        Assert.Equal("0001", IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "TPLists", "latestTPUpdate.txt"))(0))
+        Assert.DoesNotContain(Application.OpenForms.OfType(Of Global.Update.DLStatus)(), Function(f) f.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub J33_DownloadFromFileList_reports_an_item_the_server_lacks()
+        Serve("lib/filelist.ddc", "fehlt.bin" & vbLf & "data.bin" & vbLf)
+        Serve("lib/data.bin", setup)
+        Dim dir As String = IO.Path.Combine(UI.StubFolder, "j33")
+        IO.Directory.CreateDirectory(dir)
+        Assert.ThrowsAny(Of Exception)(Sub() UI.Do(Sub() Global.Update.Download.DownloadFromFileList("http://" & UI.StubIP & ":8080/lib", dir, "Liste", True, True)))
+    End Sub
+
+    <Fact>
+    Public Sub J33_failed_downloads_into_a_missing_folder_leave_the_server_free_for_the_next()
+        Serve("lib/filelist.ddc", "data.bin" & vbLf)
+        Serve("lib/data.bin", setup)
+        Dim dir As String = IO.Path.Combine(UI.StubFolder, "j33")
+        Dim url As String = "http://" & UI.StubIP & ":8080/lib"
+        For i As Integer = 1 To 2
+            Assert.ThrowsAny(Of Exception)(Sub() UI.Do(Sub() Global.Update.Download.DownloadFromFileList(url, dir & "/fehlt", "Liste", True, True)))
+        Next
+        IO.Directory.CreateDirectory(dir)
+        UI.Do(Sub() Global.Update.Download.DownloadFromFileList(url, dir, "Liste", True, True))
+        Assert.Equal(setup, IO.File.ReadAllBytes(dir & "/data.bin"))
+    End Sub
+
 End Class

@@ -213,11 +213,14 @@ Partial Public Class Form_Main
                     Dim DLCList As New StreamReader(Application.StartupPath & "\TPLists\filelist.txt")
                     Do Until DLCList.Peek < 0
                         file = DLCList.ReadLine
+                        If file = "" OrElse Path.GetFileName(file) <> file Then Continue Do
                         If IO.File.Exists(Application.StartupPath & "\TPLists\" & file) Then IO.File.Delete(Application.StartupPath & "\TPLists\" & file)
                         Global.Update.Download.DownloadFile("http://" & My.Settings.UpdateServer & "/download/tools/onetcast/" & server & "/" & file, Application.StartupPath & "\TPLists\", "Download von: download.example/download... " & vbNewLine & vbNewLine & "Datei: " & file, True, True)
                     Loop
+                    DLCList.Close()
 
                 Catch ex As Exception
+                    Global.Update.Download.DownloadInfoClose()
                     MessageBox.Show("Beim herunterladen des Updates ist ein Fehler aufgetreten !", "Download abgebrochen...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End Try
@@ -285,6 +288,8 @@ Partial Public Class Form_Main
             Dim sw = New StreamWriter(Application.StartupPath & "\DDCGLog.txt")
             sw.WriteLine(Now & ": " & ex.ToString)
             sw.Close()
+            If Stream IsNot Nothing Then Stream.Close()
+            If Response IsNot Nothing Then Response.Close()
             If Hardcore = True Then
                 MessageBox.Show("Zum Fortfahren benötigen Sie eine aktive Internetverbindung ! Das Programm wird beendet...", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 End
@@ -326,9 +331,9 @@ Partial Public Class Form_Main
                 Writer.Write(bytesToRead, 0, readCount)
                 Form5.ProgressBar1.Value += readCount
                 Form5.ProgressBar1.Update()
-                downloadSize = CInt(downloadSize + readCount / 1000)
+                downloadSize = downloadSize + readCount
                 max = CInt(Response.ContentLength / 1000)
-                Form5.Label3.Text = downloadSize & " KB von: " & max & " KB"
+                Form5.Label3.Text = CInt(downloadSize / 1000) & " KB von: " & max & " KB"
                 Application.DoEvents()
             Loop While Not readCount = 0
             Writer.Close()

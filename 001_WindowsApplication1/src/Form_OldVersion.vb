@@ -152,10 +152,10 @@ Public Class Form_OldVersion
                 Form5.ProgressBar1.Update()
 
 
-                aktDownload += iBytes / 1000
+                aktDownload += iBytes
                 ContentLength = objResp.ContentLength / 1000
 
-                Form5.Label3.Text = aktDownload & " KB von: " & ContentLength & " KB"
+                Form5.Label3.Text = CInt(aktDownload / 1000) & " KB von: " & ContentLength & " KB"
 
 
                 Application.DoEvents()

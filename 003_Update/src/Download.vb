@@ -50,6 +50,7 @@ Public Class Download
         Dim outFile As FileStream
         Dim strFolder As String
         Dim writer As BinaryWriter
+        Dim oResponse As HttpWebResponse
         strFolder = Destination & "\"
 
         Dim bufByte() As Byte = New [Byte](1024) {}
@@ -64,7 +65,6 @@ Public Class Download
 
         Try
             Dim oRequest As HttpWebRequest
-            Dim oResponse As HttpWebResponse
             oRequest = WebRequest.Create(url)
             oResponse = oRequest.GetResponse()
             DownloadStatus.ProgressBar1.Maximum = oResponse.ContentLength
@@ -78,9 +78,9 @@ Public Class Download
                 writer.Write(bufByte, 0, intOffset)
                 DownloadStatus.ProgressBar1.Value += intOffset
                 DownloadStatus.ProgressBar1.Update()
-                intDownloadet = intDownloadet + (intOffset / 1000)
+                intDownloadet = intDownloadet + intOffset
                 intLenght = oResponse.ContentLength / 1000
-                DownloadStatus.Label3.Text = intDownloadet & " KB von: " & intLenght & " KB"
+                DownloadStatus.Label3.Text = CInt(intDownloadet / 1000) & " KB von: " & intLenght & " KB"
                 Application.DoEvents()
             Loop Until intOffset = 0
             writer.Close()
@@ -90,9 +90,12 @@ Public Class Download
                 DownloadStatus.Hide()
             End If
         Catch
+            If outFile IsNot Nothing Then outFile.Close()
+            If oResponse IsNot Nothing Then oResponse.Close()
             If KeepDownloadInfoAlive = False Then
                 DownloadStatus.Hide()
             End If
+            Throw
         End Try
 
     End Sub
@@ -129,6 +132,9 @@ Public Class Download
                 DownloadItem(strURL & "/" & DownloadElement, DownloadElement, Destination)
             Loop
         Catch
+            DownloadStatus.Hide()
+            readerFileList.Close()
+            Throw
         End Try
         DownloadStatus.Hide()
         readerFileList.Close()
@@ -142,6 +148,7 @@ Public Class Download
         Dim reader As BinaryReader
         Dim outFile As FileStream
         Dim writer As BinaryWriter
+        Dim oResponse As HttpWebResponse
         Dim bufByte() As Byte = New [Byte](1024) {}
         Dim intOffset, intLenght As Integer
         Dim intDownloadet As Integer
@@ -154,7 +161,6 @@ Public Class Download
                 Exit Sub
             End If
             Dim oRequest As HttpWebRequest
-            Dim oResponse As HttpWebResponse
             oRequest = WebRequest.Create(sURL)
             oResponse = oRequest.GetResponse()
             DownloadStatus.ProgressBar1.Maximum = oResponse.ContentLength
@@ -167,15 +173,18 @@ Public Class Download
                 writer.Write(bufByte, 0, intOffset)
                 DownloadStatus.ProgressBar1.Value += intOffset
                 DownloadStatus.ProgressBar1.Update()
-                intDownloadet = intDownloadet + (intOffset / 1000)
+                intDownloadet = intDownloadet + intOffset
                 intLenght = oResponse.ContentLength / 1000
-                DownloadStatus.Label3.Text = intDownloadet & " KB von: " & intLenght & " KB"
+                DownloadStatus.Label3.Text = CInt(intDownloadet / 1000) & " KB von: " & intLenght & " KB"
                 Application.DoEvents()
             Loop Until intOffset = 0
             writer.Close()
             reader.Close()
             outFile.Close()
         Catch
+            If outFile IsNot Nothing Then outFile.Close()
+            If oResponse IsNot Nothing Then oResponse.Close()
+            Throw
         End Try
     End Sub
 End Class
