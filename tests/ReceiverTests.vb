@@ -144,14 +144,46 @@ Public Class ReceiverTests
     End Sub
 
     <Fact>
-    Public Sub Static_IP_refuses_an_empty_or_out_of_range_field()
+    Public Sub Static_IP_refuses_an_empty_out_of_range_or_non_numeric_field()
         Dim main = UI.StartProgram()
         Dim file = IO.Path.Combine(Receiver, "config", "static.ip")
         IO.File.Delete(file)
         StaticIP(main, {"192.168.1.50", "", "255.255.255.0"}, True)
         StaticIP(main, {"192.168.1.300", "192.168.1.1", "255.255.255.0"}, True)
-        Assert.Equal({"Missing IP Adress...", "IP Adress out of range...", "Missing IP Adress..."}, UI.Seen.Where(Function(s) s.Contains("IP Adress") AndAlso s.Contains(": ")).Select(Function(s) s.Split(":"c)(0)))
+        StaticIP(main, {"192.168.l.50", "192.168.1.1", "255.255.255.0"}, True)
+        Assert.Equal({"Missing IP Adress...", "IP Adress out of range...", "Missing IP Adress...", "Missing IP Adress..."}, UI.Seen.Where(Function(s) s.Contains("IP Adress") AndAlso s.Contains(": ")).Select(Function(s) s.Split(":"c)(0)))
         Assert.False(IO.File.Exists(file))
+    End Sub
+
+    <Fact>
+    Public Sub J27_LAN_search_reads_an_ARP_table_longer_than_the_pipe_buffer()
+        ' An "arp" put first on the PATH prints a Windows ARP table of 1200 entries (over 64 KB,
+        ' the pipe's buffer). It gives up after 10 s, so a reader that waits for its exit first
+        ' gets the first 64 KB only, never the last entry that the search logs.
+        Dim folder = IO.Path.Combine(UI.StubFolder, "arp")
+        IO.Directory.CreateDirectory(folder)
+        Dim table As New Text.StringBuilder("Interface: 10.0.0.5 --- 0x5" & vbCrLf & "  Internet Address      Physical Address      Type" & vbCrLf)
+        For i = 1 To 1200
+            table.Append("  " & ("10.0." & (i \ 256) & "." & (i Mod 256)).PadRight(22) & ("00-15-5d-00-" & (i \ 256).ToString("x2") & "-" & (i Mod 256).ToString("x2")).PadRight(22) & "dynamic" & vbCrLf)
+        Next
+        table.Append("  192.168.178.99        00-11-22-33-44-99     dynamic" & vbCrLf)
+        IO.File.WriteAllText(IO.Path.Combine(folder, "arp.txt"), table.ToString())
+        IO.File.WriteAllText(IO.Path.Combine(folder, "arp"), "#!/bin/sh" & vbLf & "exec timeout 10 cat """ & IO.Path.Combine(folder, "arp.txt") & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(folder, "arp")).WaitForExit()
+        Dim path = Environment.GetEnvironmentVariable("PATH")
+        Dim log = IO.Path.Combine(Application.StartupPath, "Log.txt")
+        Dim logged = If(IO.File.Exists(log), IO.File.ReadAllText(log).Length, 0)
+        Dim main = UI.StartProgram()
+        Try
+            Environment.SetEnvironmentVariable("PATH", folder & ":" & path)
+            UI.Do(Sub()
+                      main.Button2.PerformClick()
+                      main.ContextMenuStrip3.Close()
+                  End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+        Assert.Contains("MAC Adresse: 00-11-22-33-44-99", IO.File.ReadAllText(log).Substring(logged))
     End Sub
 
     <Fact>

@@ -47,10 +47,9 @@ Public Class Form11
                 Dim HardWareString As String = splitInfoTable(5).Remove(0, 8)
                 Dim LuxusPaketString As String = splitInfoTable(6).Remove(0, 10)
                 Log("FPGA_" & TestFirm)
-                ' Dots are removed and the result is compared as text, not as a number. For
-                ' example, "1.0.54" becomes "1054", which is below "1055", so the update prompt
-                ' appears.
-                If FirmwareString.Replace(".", "") < "1055" Then
+                ' The firmware is compared as a version, part by part. For example, "1.0.54" is
+                ' below "1.0.55", so the update prompt appears, and "1.0.100" is above it.
+                If New Version(FirmwareString) < New Version("1.0.55") Then
                     If My.Settings.language = "Deutsch" Then
                         MsgRslt = MessageBox.Show("Um die Octopus NET in Verbindung mit der MaxS8 Version nutzen zu können, ist mind. die Firmware Version 1.0.55 oder höher erforderlich !" & vbNewLine & vbNewLine & "Möchten Sie jetzt die Octopus NET Updateseite öffnen ?", "Update erforderlich...", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                     End If

@@ -384,8 +384,8 @@ Partial Public Class Form_Main
                 End With
 
                 Arp.Start()
-                Arp.WaitForExit()
                 sMyProgram = Arp.StandardOutput.ReadToEnd
+                Arp.WaitForExit()
 
                 Dim ArpWriter As New System.IO.StreamWriter((Application.StartupPath & "\IPAddress"))
                 ArpWriter.Write(sMyProgram)
@@ -403,7 +403,7 @@ Partial Public Class Form_Main
 
 
             Log("IPAdress Streamreader wird dimensioniert")
-            Dim IPAddresse As New System.IO.StreamReader((Application.StartupPath & "\IPAddress"))
+            Using IPAddresse As New System.IO.StreamReader((Application.StartupPath & "\IPAddress"))
 
             Log("Starte auslesen")
 
@@ -524,6 +524,7 @@ Partial Public Class Form_Main
             ContextMenuStrip3.Show(pPosition)
 
             IPAddresse.Close()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -336,9 +336,10 @@ Public Class Form_StaticIP
         ProgressBar1.Step = 1
 
         'Sprachunabhängiger Button
-        If TextBox1.Text = Nothing Or TextBox2.Text = Nothing Or TextBox3.Text = Nothing Or TextBox4.Text = Nothing Then
+        If TextBox1.Text = Nothing Or TextBox2.Text = Nothing Or TextBox3.Text = Nothing Or TextBox4.Text = Nothing Or Not Net.IPAddress.TryParse(TextBox2.Text, Nothing) Or Not Net.IPAddress.TryParse(TextBox3.Text, Nothing) Or Not Net.IPAddress.TryParse(TextBox4.Text, Nothing) Then
             ' Reached when any of the four boxes is empty, including a box just cleared by the
-            ' range check.
+            ' range check, or when the address, gateway or netmask is no IP address, such as one
+            ' with a part that is not a number.
             If My.Settings.language = "Deutsch" Then
                 MsgBox("Bitte füllen Sie alle Felder mit einer gültigen IP Adresse aus.", MsgBoxStyle.Critical, "Missing IP Adress...")
             End If
