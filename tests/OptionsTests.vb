@@ -72,6 +72,30 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
+    Public Sub Channel_sync_in_a_list_sorted_by_frequency_keeps_the_other_channels_returnable()
+        Dim main = UI.StartProgram()
+        Dim back As String() = Nothing
+        Try
+            UI.Do(Sub()
+                      main.ComboBox1.SelectedIndex = 0
+                      ' By frequency ZDF comes third, where the file, sorted by name, has Sport Extra.
+                      GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.ListView1, {New ColumnClickEventArgs(3)})
+                      Add(main, "ZDF")
+                      main.KanäleInTransponderlisteBeimLadenSynchroniesierenToolStripMenuItem.PerformClick()
+                      main.ComboBox1.SelectedIndex = 1
+                      main.ComboBox1.SelectedIndex = 0
+                      Add(main, "Sport Extra")
+                      main.ListView3.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "Sport Extra").Selected = True
+                      main.Button9.PerformClick()
+                      back = Names(main.ListView1)
+                  End Sub)
+        Finally
+            UI.Do(Sub() If main.KanäleInTransponderlisteBeimLadenSynchroniesierenToolStripMenuItem.Checked Then main.KanäleInTransponderlisteBeimLadenSynchroniesierenToolStripMenuItem.PerformClick())
+        End Try
+        Assert.Equal({"Bayern 3", "Das Erste", "Sport Extra"}, back.OrderBy(Function(n) n))
+    End Sub
+
+    <Fact>
     Public Sub Language_switch_changes_the_texts_and_is_kept()
         Dim main = UI.StartProgram()
         Dim english, afterRestart, german As String

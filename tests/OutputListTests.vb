@@ -157,14 +157,17 @@ Public Class OutputListTests
                   DoubleClick(main.ListView1, "Delta")
                   main.RadioButton1.Checked = True
                   DoubleClick(main.ListView1, "Delta")
+                  ' A free channel ahead of the transponder's CI channel is passed over, not the end of the check.
+                  DoubleClick(main.ListView1, "Kanal 03")
                   DoubleClick(main.ListView1, "Kanal 01")
                   main.RadioButton4.Checked = True
                   DoubleClick(main.ListView1, "Kanal 02")
+                  Menu(main, main.ListView1, "Alle Kanäle dieses Transponders hinzufügen", "Kanal 02")
                   rows = Out(main, 1, 17)
               End Sub)
-        Assert.Equal({"Alpha HD|CI 1", "Delta|Auto CI", "Kanal 01|Auto CI"}, rows)
+        Assert.Equal({"Alpha HD|CI 1", "Delta|Auto CI", "Kanal 03|FTA", "Kanal 01|Auto CI"}, rows)
         Assert.Contains(UI.Seen, Function(s) s.StartsWith("Das CI wird bereits verwendet"))
-        Assert.Contains(UI.Seen, Function(s) s.StartsWith("Unterschiedliche CI Konfiguration erkannt"))
+        Assert.Equal(2, UI.Seen.Where(Function(s) s.StartsWith("Unterschiedliche CI Konfiguration erkannt")).Count())
     End Sub
 
     <Fact>
@@ -228,8 +231,13 @@ Public Class OutputListTests
                   SelectRows(main.ListView3, "Delta")
                   Key(main.ListView3, Keys.F12)
                   orders.Add(String.Join(",", Out(main, 0, 1)))
+                  ' With no channel selected both buttons leave the list as it is.
+                  main.ListView3.SelectedItems.Clear()
+                  main.Button6.PerformClick()
+                  main.Button7.PerformClick()
+                  orders.Add(String.Join(",", Out(main, 0, 1)))
               End Sub)
-        Assert.Equal({"1|Alpha HD,2|Delta,3|Beta", "1|Delta,2|Alpha HD,3|Beta", "1|Delta,2|Beta,3|Alpha HD", "1|Beta,2|Delta,3|Alpha HD"}, orders)
+        Assert.Equal({"1|Alpha HD,2|Delta,3|Beta", "1|Delta,2|Alpha HD,3|Beta", "1|Delta,2|Beta,3|Alpha HD", "1|Beta,2|Delta,3|Alpha HD", "1|Beta,2|Delta,3|Alpha HD"}, orders)
     End Sub
 
     <Fact>

@@ -85,6 +85,32 @@ Public Class ReceiverTests
     End Sub
 
     <Fact>
+    Public Sub Both_writers_keep_the_PIDs_apart_around_an_empty_teletext_PID()
+        Dim main = UI.StartProgram()
+        Dim list = IO.Path.Combine(Application.StartupPath, "TPLists", "Leer.csv")
+        UI.WriteTransponderList(list, {"Omega|1|11494|h|22000|102|101|100|101||10301|1019|0|1|0|0"})
+        UI.Do(Sub()
+                  main.CheckBox1.Checked = True
+                  main.TextBox5.Text = "5"
+                  main.LastOpenDocument1ToolStripMenuItem.Text = list
+                  main.LastOpenDocument1ToolStripMenuItem.PerformClick()
+              End Sub)
+        Add(main, "Omega")
+        Dim simple = IO.Path.Combine(UI.StubFolder, "pids-simple.csv"), advanced = IO.Path.Combine(UI.StubFolder, "pids-advanced.csv")
+        IO.File.Delete(simple)
+        IO.File.Delete(advanced)
+        Export(main, Function(d) d.Save, simple)
+        ' A TTL other than 5 takes the advanced writer.
+        UI.Do(Sub()
+                  main.ListView3.Items(0).Selected = True
+                  main.TextBox9.Text = "7"
+              End Sub)
+        Export(main, Function(d) d.Save, advanced)
+        Assert.Equal("""Omega"",""?src=1&freq=11494&msys=dvbs&sr=22000&pol=h"",""P0:100:101:101:102"",""""", IO.File.ReadAllLines(simple)(1))
+        Assert.Equal("""Omega"",""?src=1&freq=11494&msys=dvbs&sr=22000&pol=h"",""P0:100:101:101:102"",""RTP"",""239.5.2.1"",6670,7,""""", IO.File.ReadAllLines(advanced)(1))
+    End Sub
+
+    <Fact>
     Public Sub More_than_12_streams_are_refused_by_both_writers()
         Dim main = StartMulticast()
         For round = 1 To 5

@@ -431,7 +431,7 @@ Partial Public Class Form_Main
 
         ' Brings the moved item into view and returns focus to the list, so the next click can
         ' move it again.
-        ListView3.SelectedItems(0).EnsureVisible()
+        If ListView3.SelectedItems.Count > 0 Then ListView3.SelectedItems(0).EnsureVisible()
         ListView3.Select()
     End Sub
 
@@ -511,7 +511,7 @@ Partial Public Class Form_Main
             ListView3.Items(irow).SubItems(0).Text = irow + 1
         Next
 
-        ListView3.SelectedItems(0).EnsureVisible()
+        If ListView3.SelectedItems.Count > 0 Then ListView3.SelectedItems(0).EnsureVisible()
         ListView3.Select()
     End Sub
 End Class

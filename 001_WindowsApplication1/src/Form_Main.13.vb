@@ -407,15 +407,17 @@ Partial Public Class Form_Main
                             ' written with "-" as REQUEST and only its own PIDs.
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
                                 If strPrev.Contains(":::") Then strPrev = strPrev.Replace(":::", "")
-                                ' The runs are removed longest first, so a run of three colons
-                                ' left by empty fields vanishes whole instead of leaving a stray
-                                ' colon. For example, "P100:200:::" becomes "P100:200". The whole
-                                ' line is affected, title included; single colons such as "L1:3"
-                                ' are kept.
+                                ' A run of colons left by empty fields between two values is first
+                                ' cut to one colon, so "P100::200" becomes "P100:200". The runs
+                                ' left, at the end of a field, are removed longest first, so a run
+                                ' of three colons vanishes whole instead of leaving a stray colon.
+                                ' For example, "P100:200:::" becomes "P100:200". The whole line is
+                                ' affected, title included; single colons such as "L1:3" are kept.
                                 If strPrev.Contains("::") Then strPrev = strPrev.Replace("::", "")
                                 sw.WriteLine(strPrev)
                             Else
@@ -426,6 +428,7 @@ Partial Public Class Form_Main
                             ' started.
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -468,6 +471,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -479,6 +483,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -519,6 +524,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -530,6 +536,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -568,6 +575,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -579,6 +587,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & "&plp=" & sPId & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")

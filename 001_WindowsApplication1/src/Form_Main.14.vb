@@ -294,9 +294,11 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                ' Runs of two to six colons left by empty PID fields are deleted,
-                                ' longest first, so a long run is removed in one step instead of
-                                ' leaving a single colon behind.
+                                ' A run of colons left by empty PID fields between two values is cut
+                                ' to one colon. Runs of two to six colons at the end of a field are
+                                ' deleted, longest first, so a long run is removed in one step
+                                ' instead of leaving a single colon behind.
+                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -311,6 +313,7 @@ Partial Public Class Form_Main
                                 'Addline CI !
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -351,6 +354,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -365,6 +369,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -405,6 +410,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -419,6 +425,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -457,6 +464,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -471,6 +479,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & CASys & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
+                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")

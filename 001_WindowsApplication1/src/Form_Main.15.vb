@@ -249,20 +249,20 @@ Partial Public Class Form_Main
         ' (0, 23, 46, for 1150) and 25-line entries (0, 25, 50, for 1180). The first layout that
         ' matches wins.
         If (Int32.TryParse(oldstrArr(0).ToString, result) And Int32.TryParse(oldstrArr(22).ToString, result) And Int32.TryParse(oldstrArr(44).ToString, result)) AndAlso
-            (oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1 And oldstrArr(22).ToString = 0 Or oldstrArr(22).ToString = 1 Or oldstrArr(22).ToString = 2 And
-            oldstrArr(44).ToString = 0 Or oldstrArr(44).ToString = 1 Or oldstrArr(44).ToString = 2 Or oldstrArr(44).ToString = 3) Then
+            ((oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1) And (oldstrArr(22).ToString = 0 Or oldstrArr(22).ToString = 1 Or oldstrArr(22).ToString = 2) And
+            (oldstrArr(44).ToString = 0 Or oldstrArr(44).ToString = 1 Or oldstrArr(44).ToString = 2 Or oldstrArr(44).ToString = 3)) Then
 
             VER = 1040
 
         ElseIf (Int32.TryParse(oldstrArr(0).ToString, result) And Int32.TryParse(oldstrArr(23).ToString, result) And Int32.TryParse(oldstrArr(46).ToString, result)) AndAlso
-            (oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1 And oldstrArr(23).ToString = 0 Or oldstrArr(23).ToString = 1 Or oldstrArr(23).ToString = 2 And
-            oldstrArr(46).ToString = 0 Or oldstrArr(46).ToString = 1 Or oldstrArr(46).ToString = 2 Or oldstrArr(46).ToString = 3) Then
+            ((oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1) And (oldstrArr(23).ToString = 0 Or oldstrArr(23).ToString = 1 Or oldstrArr(23).ToString = 2) And
+            (oldstrArr(46).ToString = 0 Or oldstrArr(46).ToString = 1 Or oldstrArr(46).ToString = 2 Or oldstrArr(46).ToString = 3)) Then
 
             VER = 1150
 
         ElseIf (Int32.TryParse(oldstrArr(0).ToString, result) And Int32.TryParse(oldstrArr(25).ToString, result) And Int32.TryParse(oldstrArr(50).ToString, result)) AndAlso
-            (oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1 And oldstrArr(25).ToString = 0 Or oldstrArr(25).ToString = 1 Or oldstrArr(25).ToString = 2 And
-            oldstrArr(50).ToString = 0 Or oldstrArr(50).ToString = 1 Or oldstrArr(50).ToString = 2 Or oldstrArr(50).ToString = 3) Then
+            ((oldstrArr(0).ToString = 0 Or oldstrArr(0).ToString = 1) And (oldstrArr(25).ToString = 0 Or oldstrArr(25).ToString = 1 Or oldstrArr(25).ToString = 2) And
+            (oldstrArr(50).ToString = 0 Or oldstrArr(50).ToString = 1 Or oldstrArr(50).ToString = 2 Or oldstrArr(50).ToString = 3)) Then
 
             VER = 1180
 

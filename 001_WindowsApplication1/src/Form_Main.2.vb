@@ -164,11 +164,11 @@ Partial Public Class Form_Main
                     ' and "CI 1" gives "11494CI 1", and adding a CI 2 channel gives "11494CI 2",
                     ' so it is refused. FTA channels pass because the refusal needs CAM "Ja".
                     If group.ToString.Contains(ListView1.SelectedItems(0).SubItems(3).Text) And group.ToString.ToUpper.Contains(ListView1.SelectedItems(0).SubItems(4).Text.ToUpper) Then
-                        ' Scanning a group stops at its first FTA row, so only CI rows before it
-                        ' are compared.
+                        ' FTA rows carry no CI and are passed over, so every CI row of the group
+                        ' is compared.
                         For Each groupItem As ListViewItem In group.Items
                             ' Check if FTA or CI is present in this Transponder or Group
-                            If groupItem.SubItems(17).Text = "FTA" Then Exit For
+                            If groupItem.SubItems(17).Text = "FTA" Then Continue For
                             ' Check Config 
                             Dim Config_DB As String = groupItem.SubItems(3).Text & groupItem.SubItems(17).Text
                             ' Add Type CI Text from Radio Buttons

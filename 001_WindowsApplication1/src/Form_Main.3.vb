@@ -42,10 +42,10 @@ Partial Public Class Form_Main
         For Each itmG As ListViewGroup In ListView3.Groups
             If itmG.ToString.Contains(ListView1.SelectedItems(0).SubItems(3).Text) Then
                 For Each itmL As ListViewItem In itmG.Items
-                    ' The first FTA row in a group skips the rest of that group, because the GoTo
-                    ' target sits just before the outer Next.
+                    ' FTA rows carry no CI and are passed over; the group's other rows are
+                    ' still compared.
                     If itmL.SubItems(17).Text = "FTA" Then
-                        GoTo skipa1
+                        Continue For
                     End If
                     Dim TestCI2a As String = itmL.SubItems(3).Text & itmL.SubItems(17).Text
                     If RadioButton1.Checked = True And ListView1.SelectedItems(0).SubItems(1).Text = "Ja" Then
@@ -77,7 +77,6 @@ Partial Public Class Form_Main
                     End If
                 Next
             End If
-skipa1:
         Next
         ' Groups of other transponders are checked here. A fixed slot (CI 1 to CI 4) already used
         ' there blocks this transponder. RadioButton1 (Auto CI) has no branch in this loop, which

@@ -531,11 +531,11 @@ Partial Public Class Form_Main
                 And item.SubItems.Item(8).Text = ItemX.SubItems.Item(8).Text _
                 And item.SubItems.Item(14).Text = ItemX.SubItems.Item(16).Text Then
 
-                    ' The ListView4 row is removed first because after item.Remove() its Index is
-                    ' -1. Both lists must hold matching rows at the same index. Exit For stops
+                    ' The ListView4 row with the same texts is removed with it; ListView1 may be
+                    ' sorted by another column, so its index does not name that row. Exit For stops
                     ' enumerating ListView1 right after it was changed, so each ListView3 entry
                     ' removes at most one transponder.
-                    ListView4.Items.Item(item.Index).Remove()
+                    ListView4.Items.Remove(ListView4.Items.Cast(Of ListViewItem).First(Function(l4) l4.Text = item.Text And l4.SubItems(3).Text = item.SubItems(3).Text And l4.SubItems(8).Text = item.SubItems(8).Text And l4.SubItems(14).Text = item.SubItems(14).Text))
                     item.Remove()
                     Exit For
 
