@@ -19,17 +19,20 @@ Public Class ChannelListTests
 
     Private Shared ReadOnly AllNames() As String = {"Alpha HD", "Alpha Info", "Bravo Kabel", "Charlie Radio", "Delta T2", "Echo T", "Foxtrot Pay", "Golf Daten", "Öko Radio"}
 
-    ''' <summary>Writes the transponder list (JOBS.md layout, Windows-1252, CRLF) and gives its path.</summary>
-    Private Shared Function WriteList() As String
+    ''' <summary>Writes the transponder list (JOBS.md layout, Windows-1252, CRLF) of these rows, or of Channels, and gives its path.</summary>
+    Private Shared Function WriteList(Optional ByVal rows() As String = Nothing) As String
         Dim path As String = IO.Path.Combine(UI.StubFolder, "Gemischt.csv")
         IO.Directory.CreateDirectory(UI.StubFolder)
-        UI.WriteTransponderList(path, Channels)
+        UI.WriteTransponderList(path, If(rows, Channels))
         Return path
     End Function
 
-    ''' <summary>Starts the program and opens the list through Datei > Öffne Transponderliste aus Datei.</summary>
-    Private Shared Function StartWithList() As WindowsApplication1.Form_Main
-        Dim path As String = WriteList()
+    Private Shared Function StartWithList(Optional ByVal rows() As String = Nothing) As WindowsApplication1.Form_Main
+        Return StartWithFile(WriteList(rows))
+    End Function
+
+    ''' <summary>Starts the program and opens the file through Datei > Öffne Transponderliste aus Datei.</summary>
+    Private Shared Function StartWithFile(ByVal path As String) As WindowsApplication1.Form_Main
         Dim main = UI.StartProgram()
         UI.Answers.Enqueue(UI.PickFile(path))
         UI.Do(Sub() main.ÖffneTransponderlisteAusDateiToolStripMenuItem.PerformClick())
@@ -84,6 +87,23 @@ Public Class ChannelListTests
               End Sub)
         Assert.Equal(AllNames, Column(main.ListView1, 0))
         Assert.Equal(AllNames, Column(main.ListView4, 0))
+    End Sub
+
+    <Fact>
+    Public Sub J5_file_another_program_holds_open_for_reading_loads()
+        Using held As New IO.FileStream(WriteList(), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            Assert.Equal(AllNames, Column(StartWithFile(held.Name).ListView1, 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Second_audio_track_stays_on_its_row_where_the_file_sorts_capitals_first()
+        ' Sorted by character code, "arte" follows "ZDF"; the channel list shows it first.
+        Dim main = StartWithList({"ZDF|1|11953|h|27500|110|120|100|120|0|28006|1079|0|1|0|0",
+                                  "arte|1|10744|h|22000|401|402|400|402|0|10302|1051|0|1|0|0",
+                                  "arte|1|10744|h|22000|403|402|400|402|0|10302|1051|0|1|0|0"})
+        Assert.Equal({"arte", "ZDF"}, Column(main.ListView1, 0))
+        Assert.Equal({"401,403", "110"}, Column(main.ListView1, 11))
     End Sub
 
     <Fact>

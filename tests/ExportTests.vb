@@ -62,8 +62,8 @@ Public Class ExportTests
     ''' Starts the program, opens the list, switches to multicast mode (Device ID 5) if asked, and
     ''' adds every channel: all at once in single-cast mode, one by one in multicast mode.
     ''' </summary>
-    Private Function Prepare(ByVal multicast As Boolean, Optional ByVal extra As Integer = 0, Optional ByVal before As Action(Of WindowsApplication1.Form_Main) = Nothing) As WindowsApplication1.Form_Main
-        Dim csv = WriteList(extra)
+    Private Function Prepare(ByVal multicast As Boolean, Optional ByVal extra As Integer = 0, Optional ByVal before As Action(Of WindowsApplication1.Form_Main) = Nothing, Optional ByVal csv As String = Nothing) As WindowsApplication1.Form_Main
+        If csv Is Nothing Then csv = WriteList(extra)
         Dim main = UI.StartProgram()
         UI.Answers.Enqueue(UI.PickFile(csv))
         UI.Do(Sub() main.ÖffneTransponderlisteAusDateiToolStripMenuItem.PerformClick())
@@ -171,6 +171,32 @@ Public Class ExportTests
             "#EXTINF:0,5. Sat Radio", "rtp://239.5.2.5:6670?stype=2&onid=1&tsid=1019&svcid=28400",
             "#EXTINF:0,6. Terra T", "rtp://239.5.2.6:6670?stype=1&onid=8468&tsid=1025&svcid=514",
             "#EXTINF:0,7. Terra T2", "rtp://239.5.2.7:6670?stype=1&onid=8468&tsid=1030&svcid=770"}, satip)
+    End Sub
+
+    <Fact>
+    Public Sub Stream_playlist_leaves_out_pids_marked_N_A()
+        Dim csv = IO.Path.Combine(dir, "na.csv")
+        IO.Directory.CreateDirectory(dir)
+        UI.WriteTransponderList(csv, {"Radio Eins|1|11053|h|22000|1040|0|1001|1040|N/A|28400|1019|0|1|0|0"})
+        Dim main = Prepare(multicast:=True, csv:=csv)
+        Assert.Equal(WithIP({"#EXTM3U", "#EXTINF:0,Radio Eins", "rtsp://{ip}:554/stream=1?pids=0,1001,0,1040,1040"}), Export(main, main.Button19, "PlayList.m3u"))
+    End Sub
+
+    <Fact>
+    Public Sub Panasonic_playlist_that_cannot_be_written_says_so()
+        Dim main = Prepare(multicast:=True)
+        Dim path = IO.Path.Combine(dir, "satip.m3u")
+        Dim locked As IO.FileStream = Nothing
+        ' Another program takes the file once the dialog has accepted its name.
+        UI.Answers.Enqueue(Function(f)
+                               UI.PickFile(path)(f)
+                               locked = New IO.FileStream(path, IO.FileMode.CreateNew, IO.FileAccess.Write, IO.FileShare.None)
+                               Return DialogResult.None
+                           End Function)
+        UI.Answer(DialogResult.OK)
+        UI.Do(Sub() main.Button26.PerformClick())
+        locked.Close()
+        Assert.Contains(UI.Seen, Function(s) s.Contains(path))
     End Sub
 
     <Fact>

@@ -70,6 +70,8 @@ Public Class PackageTests
                                                  packer.TextBox1.Text = rename
                                              End If
                                              packer.Button1.PerformClick()
+                                             ' A dismissed delivery choice leaves the packer open.
+                                             If packer.Visible Then packer.Close()
                                          End Sub
                    wait.Start()
                    Return DialogResult.None
@@ -221,6 +223,30 @@ Public Class PackageTests
 
         Assert.Contains("Astra.csv", UI.Seen)
         Assert.Equal(SatelliteList, ReadZip(zipPath)("3/Astra 19.2E.csv"))
+    End Sub
+
+    ''' <summary>Closing the delivery choice (Dialog5 for the current list, Dialog6 in the DMS Packer) with its close box neither saves nor loads a package.</summary>
+    <Fact>
+    Public Sub Dismissed_delivery_choice_saves_and_loads_nothing()
+        Dim main = StartWithSatellite()
+        AddChannels(main, "Das Erste")
+        Dim listPath = IO.Path.Combine(Folder, "Astra.csv")
+        IO.File.WriteAllText(listPath, SatelliteList)
+        Dim dismiss As Func(Of Form, DialogResult) = Function(f)
+                                                        f.Close()
+                                                        Return DialogResult.None
+                                                    End Function
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answers.Enqueue(dismiss)
+        UI.Do(Sub() main.Button17.PerformClick())
+        UI.Answers.Enqueue(PackWhenFilled())
+        UI.Answers.Enqueue(UI.PickFile(listPath))
+        UI.Answer(DialogResult.OK)
+        UI.Answers.Enqueue(dismiss)
+        UI.Do(Sub() main.DMSPackerToolStripMenuItem.PerformClick())
+
+        Assert.Equal(2, UI.Seen.Where(Function(s) s = "DMS Package laden / erstellen...").Count())
+        Assert.DoesNotContain("DMS / BrowserTV Package speichern...", UI.Seen)
     End Sub
 
     ''' <summary>A saved list without rows does not tell its system: SelectSystem asks, Cancel is DVB-C (no source).</summary>

@@ -4,6 +4,8 @@
 Public Class Dialog5
 
     Private Sub Dialog5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Closed with its close box, the dialog would otherwise give the last choice again.
+        DialogResult = Windows.Forms.DialogResult.None
         ' Rebuilt on every load, so the address shown is whatever Form_Main.TextBox2 holds when
         ' the dialog opens.
         Label1.Text = "Für die Erstellung eines DMS / BrowserTV Packages, stehen Ihnen folgende Möglichkeiten zur Verfügung:" + vbCrLf + vbCrLf + _
@@ -22,8 +24,8 @@ Public Class Dialog5
     End Sub
 
     Private Sub Create_and_Load_Click(sender As Object, e As EventArgs) Handles Create_and_Load.Click
-        ' Cancel means load directly and also save locally.
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        ' Yes means load directly and also save locally; Cancel is left to the close box.
+        DialogResult = Windows.Forms.DialogResult.Yes
         Close()
     End Sub
 

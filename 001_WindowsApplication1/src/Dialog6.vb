@@ -1,9 +1,11 @@
 ''' <summary>
-''' Same choices as Dialog5 without the single channel file, so only OK, Cancel or Abort come back.
+''' Same choices as Dialog5 without the single channel file: OK, Yes or Abort, or Cancel when closed.
 ''' </summary>
 Public Class Dialog6
 
     Private Sub Dialog5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Closed with its close box, the dialog would otherwise give the last choice again.
+        DialogResult = Windows.Forms.DialogResult.None
         ' The address comes from Form_Main.TextBox2 as it stands when the dialog loads.
         Label1.Text = "Für die Erstellung eines DMS / BrowserTV Packages, stehen Ihnen folgende Möglichkeiten zur Verfügung:" + vbCrLf + vbCrLf + _
                         "DMS/BrowserTV Package:  Direkt laden (IP-Adresse: " + Form_Main.TextBox2.Text + ")" + vbCrLf + _
@@ -18,8 +20,8 @@ Public Class Dialog6
     End Sub
 
     Private Sub Create_and_Load_Click(sender As Object, e As EventArgs) Handles Create_and_Load.Click
-        ' Cancel means load directly and save.
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        ' Yes means load directly and save; Cancel is left to the close box.
+        DialogResult = Windows.Forms.DialogResult.Yes
         Close()
     End Sub
 

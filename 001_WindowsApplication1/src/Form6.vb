@@ -84,7 +84,7 @@ Public Class Form6
     End Sub
 
     ''' <summary>
-    ''' OK saves the package only, Cancel loads it to the receiver and saves it, Abort only loads
+    ''' OK saves the package only, Yes loads it to the receiver and saves it, Abort only loads
     ''' it (from dmspackage.zip beside the program). Retry, offered by Dialog5 alone, saves the
     ''' current list as a single channel list instead.
     ''' </summary>
@@ -96,7 +96,7 @@ Public Class Form6
         Select Case result
             Case Windows.Forms.DialogResult.OK
                 DMSUpload = False : DMSSave = True
-            Case Windows.Forms.DialogResult.Cancel
+            Case Windows.Forms.DialogResult.Yes
                 DMSUpload = True : DMSSave = True
             Case Windows.Forms.DialogResult.Abort
                 DMSUpload = True : DMSSave = False

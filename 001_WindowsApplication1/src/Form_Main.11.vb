@@ -103,14 +103,17 @@ Partial Public Class Form_Main
             Do
                 delimiters = sr.ReadLine.Split("=")
             Loop Until ComboBox1.SelectedItem = delimiters(0)
-            ' A matching line without "=" has no index 1; the inner Catch skips loading it.
+            ' A matching line without "=" has no index 1; the inner Catch reports it, as it does a
+            ' list that cannot be loaded.
             Try 'Für den Fall das TPLoad.ini falsch geschrieben wurde
                 LetzteGeladeneTransponderliste = Application.StartupPath & "\TPLists\" & delimiters(1)
                 loadCSV(Application.StartupPath & "\TPLists\" & delimiters(1))
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         Catch ex As Exception
         End Try
+        sr.Close()
 
     End Sub
 
@@ -259,12 +262,13 @@ Partial Public Class Form_Main
             End With
             If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim filenameWithPath As String = Me.SaveFileDialog1.FileName
-                ' EndsWith is case-sensitive, so "LIST.M3U" or any other extension writes nothing.
-                ' The three checks never overlap, because ".m3u8" does not end in ".m3u". ".xspf"
-                ' is not in the filter, but a typed name with that ending is handled.
-                If SaveFileDialog1.FileName.EndsWith(".m3u") Then m3uWriter(filenameWithPath)
-                If SaveFileDialog1.FileName.EndsWith(".m3u8") Then m3u8Writer(filenameWithPath)
-                If SaveFileDialog1.FileName.EndsWith(".xspf") Then XMLWriter(filenameWithPath)
+                ' The extension is compared in lower case, so "LIST.M3U" is written too; any other
+                ' extension writes nothing. The three checks never overlap, because ".m3u8" does not
+                ' end in ".m3u". ".xspf" is not in the filter, but a typed name with that ending is
+                ' handled.
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".m3u") Then m3uWriter(filenameWithPath)
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".m3u8") Then m3u8Writer(filenameWithPath)
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".xspf") Then XMLWriter(filenameWithPath)
 
             End If
         End If

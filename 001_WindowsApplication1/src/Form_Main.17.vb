@@ -563,7 +563,8 @@ Partial Public Class Form_Main
 
                         Try
 
-                            TextBox1.Text = "rtsp://" + TextBox2.Text + ":554/stream=" + ListView3.Items(i).SubItems(0).Text + "?pids=" + ListView3.Items(i).SubItems(7).Text + "," + ListView3.Items(i).SubItems(8).Text + "," + ListView3.Items(i).SubItems(9).Text + "," + ListView3.Items(i).SubItems(10).Text + "," + ListView3.Items(i).SubItems(11).Text
+                            ' "N/A" marks an absent PID and is left out of the list.
+                            TextBox1.Text = ("rtsp://" + TextBox2.Text + ":554/stream=" + ListView3.Items(i).SubItems(0).Text + "?pids=" + ListView3.Items(i).SubItems(7).Text + "," + ListView3.Items(i).SubItems(8).Text + "," + ListView3.Items(i).SubItems(9).Text + "," + ListView3.Items(i).SubItems(10).Text + "," + ListView3.Items(i).SubItems(11).Text).Replace(",N/A", "")
                             ' Column 22 is appended as it is, so its commas stay as PID separators
                             ' in the URL.
                             If Not ListView3.Items(i).SubItems(22).Text = "N/A" Then TextBox1.Text = TextBox1.Text & "," & ListView3.Items(i).SubItems(22).Text
@@ -591,7 +592,8 @@ Partial Public Class Form_Main
 
                     Writer.Close()
 
-                Catch
+                Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
 
             End If

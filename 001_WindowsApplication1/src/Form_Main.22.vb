@@ -25,10 +25,9 @@ Partial Public Class Form_Main
 
         If Dialog7.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            ' The match is exact and case-sensitive, so names that differ only in case are both
-            ' accepted.
+            ' Letter case is ignored, because each name also names files in tmp\.
             For Each cbItem In ComboBox4.Items
-                If cbItem.ToString = Dialog7.TextBox1.Text Then
+                If cbItem.ToString.ToLower = Dialog7.TextBox1.Text.ToLower Then
                     ' Only "Deutsch" and "English" produce a message. With any other language
                     ' setting the duplicate is still rejected, but silently.
                     If My.Settings.language = "Deutsch" Then
@@ -212,7 +211,7 @@ Partial Public Class Form_Main
             LetzteGeladeneTransponderliste = sPath
 
             ' Both list views are emptied before loadCSV, so the load starts from empty views. If
-            ' loading fails, the exception is ignored and the views stay empty.
+            ' loading fails, its message is shown and the views stay empty.
             ListView1.Items.Clear()
             ListView4.Items.Clear()
 
@@ -230,6 +229,7 @@ Partial Public Class Form_Main
             loadCSV(sPath)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -259,6 +259,7 @@ Partial Public Class Form_Main
             loadCSV(sPath)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -287,6 +288,7 @@ Partial Public Class Form_Main
             loadCSV(sPath)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -314,6 +316,7 @@ Partial Public Class Form_Main
             loadCSV(sPath)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -143,6 +143,7 @@ Partial Public Class Form_Main
                             Next
                             SW.Close()
                         Catch ex As Exception
+                            MsgBox(ex.Message)
                         End Try
                         ' TextBox1 only holds each URL while it is written. It is cleared whether
                         ' or not the export succeeded.

@@ -63,18 +63,18 @@ Partial Public Class Form_Main
 
                 Dim Path As String = SaveFileDialog1.FileName
 
-                ' Each extension is tested on its own. ".m3u8" does not end with ".m3u", so one
-                ' name triggers at most one writer. A name with any other ending, or with
-                ' upper-case letters in the extension, writes no file.
-                If SaveFileDialog1.FileName.EndsWith(".m3u") Then
+                ' Each extension is tested on its own, in lower case. ".m3u8" does not end with
+                ' ".m3u", so one name triggers at most one writer. A name with any other ending
+                ' writes no file.
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".m3u") Then
                     m3uWriter(Path)
                 End If
 
-                If SaveFileDialog1.FileName.EndsWith(".m3u8") Then
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".m3u8") Then
                     m3u8Writer(Path)
                 End If
 
-                If SaveFileDialog1.FileName.EndsWith(".xspf") Then
+                If SaveFileDialog1.FileName.ToLower.EndsWith(".xspf") Then
                     XMLWriter(Path)
                 End If
 

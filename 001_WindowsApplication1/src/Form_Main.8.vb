@@ -345,7 +345,7 @@ Partial Public Class Form_Main
 
     ''' <summary>
     ''' Lets the user pick a transponder CSV and loads it through loadCSV. Errors from any step,
-    ''' including loadCSV, are swallowed without a message.
+    ''' including loadCSV, are shown with their message.
     ''' </summary>
     Private Sub OpenFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
@@ -383,8 +383,8 @@ Partial Public Class Form_Main
             ComboBox1.SelectedItem = Nothing
             CustomList = orgfilename
             loadCSV(myfile)
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -33,7 +33,7 @@ Partial Public Class Form_Main
         Dim lines = 0
         ' This first pass only counts lines, including the root line, to size the progress bar.
         ' The file is opened again for reading below.
-        Using fs As FileStream = New FileStream(PathtoCSV, FileMode.Open)
+        Using fs As FileStream = New FileStream(PathtoCSV, FileMode.Open, FileAccess.Read)
 
             Using sr2 As StreamReader = New StreamReader(fs)
 
@@ -84,6 +84,8 @@ Partial Public Class Form_Main
             Dim System5 As Boolean 'Antenne DVBT2
 
             Dim FreqSave As Integer = -1
+            ' ListView1 sorts each row in as it is added, so its last row is kept by reference.
+            Dim ItemSave As System.Windows.Forms.ListViewItem
 
             ' The loop has no exit test. At end of file ReadLine returns Nothing, Split then
             ' throws, and the outer Catch ends the load. Any other exception, such as a row with
@@ -170,7 +172,7 @@ Partial Public Class Form_Main
                 And Columns(12) = lnb _
                 And lnb <> 0 Then
 
-                    ListView1.Items(FreqSave).SubItems(11).Text = ListView1.Items(FreqSave).SubItems(11).Text & "," & Columns(11)
+                    ItemSave.SubItems(11).Text = ItemSave.SubItems(11).Text & "," & Columns(11)
                     ListView4.Items(FreqSave).SubItems(11).Text = ListView4.Items(FreqSave).SubItems(11).Text & "," & Columns(11)
 
                 Else
@@ -183,6 +185,7 @@ Partial Public Class Form_Main
                     Dim SortierNummer2 As String
 
                     ItemFrequenz = ListView1.Items.Add(Columns(2))
+                    ItemSave = ItemFrequenz
 
                     If Columns(19) Mod 2 = 0 Then
                         SortierNummer2 = "Nein"
@@ -366,7 +369,7 @@ Partial Public Class Form_Main
                     lnb = Columns(12)
 
                     ' FreqSave starts at -1 and counts rows added in this call. It equals the
-                    ' index of the last row in both lists only while both lists were empty before
+                    ' index of the last row in ListView4 only while it was empty before
                     ' loading.
                     FreqSave += 1
 

@@ -12,8 +12,8 @@ Public Class ListViewComparer
     End Sub
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-        ' While loadCSV fills the list (RefreshListView2), rows keep the name order of the file, so
-        ' the row added last stays last; loadCSV sorts by the chosen column when it is done.
+        ' While loadCSV fills the list (RefreshListView2), rows are sorted in by name, which need not
+        ' be the file's order; loadCSV sorts by the chosen column when it is done.
         If RefreshListView2 Then Return String.Compare(CType(x, ListViewItem).Text, CType(y, ListViewItem).Text)
         Dim a As String = Cell(x)
         Dim b As String = Cell(y)
