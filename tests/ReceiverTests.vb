@@ -61,6 +61,15 @@ Public Class ReceiverTests
         Assert.Equal(IO.File.ReadAllText(beside), IO.File.ReadAllText(IO.Path.Combine(uploads, "mclist.csv")))
         Assert.Equal(IO.File.ReadAllText(IO.Path.Combine(folder, "save.csv")), IO.File.ReadAllText(beside))
         Assert.Equal(2, UI.Seen.Where(Function(s) s.StartsWith("Upload: Die Datei wurde")).Count())
+
+        ' Closed with its close box, Dialog4 neither saves nor uploads.
+        UI.Seen.Clear()
+        UI.Answers.Enqueue(Function(f)
+                               f.Close()
+                               Return DialogResult.None
+                           End Function)
+        UI.Do(Sub() main.Button16.PerformClick())
+        Assert.Single(UI.Seen)
     End Sub
 
     <Fact>

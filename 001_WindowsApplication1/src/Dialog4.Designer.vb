@@ -32,7 +32,7 @@ Partial Class Dialog4
         Me.Save_and_Upload.Size = New System.Drawing.Size(214, 23)
         Me.Save_and_Upload.Text = "MultiCast Liste laden und ablegen"
         Me.Save_and_Upload.UseVisualStyleBackColor = True
-        Me.Save_and_Upload.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Save_and_Upload.DialogResult = System.Windows.Forms.DialogResult.Yes
         Me.Save_and_Upload.Name = "Save_and_Upload"
         '
         'Save

@@ -1,10 +1,12 @@
 ''' <summary>
-''' Same choices as Dialog6 for the multicast list: OK saves to a file only, Cancel saves and
-''' uploads, Abort uploads only.
+''' Same choices as Dialog6 for the multicast list: OK saves to a file only, Yes saves and
+''' uploads, Abort uploads only, Cancel (the close box) does nothing.
 ''' </summary>
 Public Class Dialog4
 
     Private Sub Dialog4_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Closed with its close box, the dialog would otherwise give the last choice again.
+        DialogResult = Windows.Forms.DialogResult.None
         If My.Settings.language = "English" Then
             Label1.Text = "For the MultiCast list the following options are available:" + vbCrLf + vbCrLf + _
                             "MultiCast list:  Direct load to (IP-Adress: " + Form_Main.TextBox2.Text + ")" + vbCrLf + _

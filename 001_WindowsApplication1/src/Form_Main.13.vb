@@ -142,8 +142,8 @@ Partial Public Class Form_Main
 
             Dim result As DialogResult = Dialog4.ShowDialog
 
-            ' OK saves only, Cancel saves and uploads, and Abort uploads only. Any other dialog
-            ' result exports nothing.
+            ' OK saves only, Yes saves and uploads, and Abort uploads only. Any other dialog
+            ' result, such as Cancel from the close box, exports nothing.
             Select Case result
 
                 Case DialogResult.OK
@@ -151,7 +151,7 @@ Partial Public Class Form_Main
                     If bAdvancedWriteMode = True Then WriteToFileAdvanced(False, True)
                     If bAdvancedWriteMode = False Then WriteToFileSimple(False, True)
 
-                Case DialogResult.Cancel
+                Case DialogResult.Yes
 
                     If bAdvancedWriteMode = True Then WriteToFileAdvanced(True, True)
                     If bAdvancedWriteMode = False Then WriteToFileSimple(True, True)
