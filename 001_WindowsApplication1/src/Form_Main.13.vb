@@ -168,6 +168,15 @@ Partial Public Class Form_Main
 
     End Sub
 
+    ''' <summary>
+    ''' Cuts a run of colons that empty PID fields leave between two values to one colon, so
+    ''' "P100::200" becomes "P100:200". Runs at the end of a field (before a quote) stay for the
+    ''' writers' own removal. Used by WriteToFileSimple and WriteToFileAdvanced.
+    ''' </summary>
+    Private Shared Function OneColonBetweenPids(ByVal line As String) As String
+        Return System.Text.RegularExpressions.Regex.Replace(line, ":{2,}(?![:""])", ":")
+    End Function
+
     Private Sub WriteToFileSimple(ByVal Upload As Boolean, ByVal Save As Boolean)
 
         For Each group As ListViewItem In ListView3.Items
@@ -407,7 +416,7 @@ Partial Public Class Form_Main
                             ' written with "-" as REQUEST and only its own PIDs.
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
+                                strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -428,7 +437,7 @@ Partial Public Class Form_Main
                             ' started.
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
+                                sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -471,7 +480,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
+                                strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -483,7 +492,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
+                                sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -524,7 +533,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
+                                strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -536,7 +545,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
+                                sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -575,7 +584,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup = sTitle Then
                                 Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                strPrev = System.Text.RegularExpressions.Regex.Replace(strPrev, ":{2,}(?![:""])", ":")
+                                strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
                                 If strPrev.Contains("::::") Then strPrev = strPrev.Replace("::::", "")
@@ -587,7 +596,7 @@ Partial Public Class Form_Main
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
                                 Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & "&plp=" & sPId & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
-                                sLog = System.Text.RegularExpressions.Regex.Replace(sLog, ":{2,}(?![:""])", ":")
+                                sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                                 If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")

@@ -298,7 +298,7 @@ Partial Public Class Form_Main
                                 ' to one colon. Runs of two to six colons at the end of a field are
                                 ' deleted, longest first, so a long run is removed in one step
                                 ' instead of leaving a single colon behind.
-                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
+                                addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -313,7 +313,7 @@ Partial Public Class Form_Main
                                 'Addline CI !
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
+                                addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -354,7 +354,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
+                                addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -369,7 +369,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
+                                addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -410,7 +410,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
+                                addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -425,7 +425,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
+                                addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
@@ -464,7 +464,7 @@ Partial Public Class Form_Main
                             If lastGroup = REQUEST Then
                                 Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline = System.Text.RegularExpressions.Regex.Replace(addline, ":{2,}(?![:""])", ":")
+                                addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                                 If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
                                 If addline.Contains("::::") Then addline = addline.Replace("::::", "")
@@ -479,7 +479,7 @@ Partial Public Class Form_Main
                                 'Addline
                                 Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & CASys & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
 
-                                addline2 = System.Text.RegularExpressions.Regex.Replace(addline2, ":{2,}(?![:""])", ":")
+                                addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
                                 If addline2.Contains(":::::") Then addline2 = addline2.Replace(":::::", "")
                                 If addline2.Contains("::::") Then addline2 = addline2.Replace("::::", "")
