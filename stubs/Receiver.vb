@@ -85,8 +85,8 @@ Module Receiver
 
     ''' <summary>
     ''' The rows of the start page's info table, each a label of the length the program cuts off
-    ''' (Form11.vb, Form_Main.22.vb) and its value. The FPGA is the MaxS8 one (307) when
-    ''' /config/gtl.enabled exists, as Form11 sets it.
+    ''' (Form11.vb, Form_Main.RecentListsAndReceiverSearch.vb) and its value. The FPGA is the
+    ''' MaxS8 one (307) when /config/gtl.enabled exists, as Form11 sets it.
     ''' </summary>
     Private Function InfoRows() As String()
         Dim fpga As String = If(IO.File.Exists(Local("/config/gtl.enabled")), "307", "300")
