@@ -99,10 +99,10 @@ Partial Public Class Form_Main
         Dim ttl As String
         Dim addr As String
         Dim Ci2 As String
-        Dim CASys As String
+        Dim plp As String
         Dim pids As String
-        Dim lanport As String
-        Dim lang2 As String
+        Dim proto As String
+        Dim lanports As String
         Dim CiPmt As String
         Dim lastGroup As String
         Dim REQUEST As String
@@ -178,7 +178,7 @@ Partial Public Class Form_Main
                 origDVBS2 = lvii.SubItems(5).Text
                 frequenz = lvii.SubItems(3).Text
                 symrate = lvii.SubItems(6).Text
-                CASys = lvii.SubItems(14).Text
+                plp = lvii.SubItems(14).Text
 
                 'Band-Breite oder Polarisation
                 polachse = lvii.SubItems(4).Text
@@ -205,12 +205,12 @@ Partial Public Class Form_Main
                 ' Language PIDs are comma-separated in the list. They are joined with colons when
                 ' the PID field is built.
                 If lang = "N/A" Then lang = ""
-                lang2 = lvii.SubItems(12).Text
+                lanports = lvii.SubItems(12).Text
 
                 Dim auto As Boolean
                 auto = False
 
-                lanport = lvii.SubItems(18).Text
+                proto = lvii.SubItems(18).Text
 
                 If lvii.SubItems(19).Text = "Auto" Then
 
@@ -241,45 +241,45 @@ Partial Public Class Form_Main
                 ttl = lvii.SubItems(21).Text
 
                 ' "IGMP v3" means no port list is written.
-                If lang2 = "IGMP v3" Then lang2 = ""
+                If lanports = "IGMP v3" Then lanports = ""
 
                 ' Any of the digits 1 to 5 in column 12 turns into "L" followed by those digits,
                 ' joined by colons. They always come out ascending and without duplicates, so "3,
                 ' 1" becomes "L1:3".
-                If lang2.Contains("1") Or lang2.Contains("2") Or lang2.Contains("3") Or lang2.Contains("4") Or lang2.Contains("5") Then
+                If lanports.Contains("1") Or lanports.Contains("2") Or lanports.Contains("3") Or lanports.Contains("4") Or lanports.Contains("5") Then
                     Dim temp As String
                     Dim Temp2 As String
 
                     Temp2 = "L"
 
-                    If lang2.Contains("1") = True Then
+                    If lanports.Contains("1") = True Then
                         temp = "1:"
                         Temp2 = Temp2 & temp
                     End If
 
-                    If lang2.Contains("2") = True Then
+                    If lanports.Contains("2") = True Then
                         temp = "2:"
                         Temp2 = Temp2 & temp
                     End If
 
-                    If lang2.Contains("3") = True Then
+                    If lanports.Contains("3") = True Then
                         temp = "3:"
                         Temp2 = Temp2 & temp
                     End If
 
-                    If lang2.Contains("4") = True Then
+                    If lanports.Contains("4") = True Then
                         temp = "4:"
                         Temp2 = Temp2 & temp
                     End If
 
-                    If lang2.Contains("5") = True Then
+                    If lanports.Contains("5") = True Then
                         temp = "5:"
                         Temp2 = Temp2 & temp
                     End If
 
                     Temp2 = Temp2.Remove(Temp2.Length - 1, 1)
 
-                    lang2 = Temp2
+                    lanports = Temp2
 
                 End If
 
@@ -292,7 +292,7 @@ Partial Public Class Form_Main
                         If group = False Then
                             'Addline
                             If lastGroup = REQUEST Then
-                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 ' A run of colons left by empty PID fields between two values is cut
                                 ' to one colon. Runs of two to six colons at the end of a field are
@@ -311,7 +311,7 @@ Partial Public Class Form_Main
 
                             If lastGroup <> REQUEST Or lastGroup Is Nothing Then
                                 'Addline CI !
-                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
@@ -332,7 +332,7 @@ Partial Public Class Form_Main
 
                             'Addline
                             If lastGroup = REQUEST Then GoTo 2
-                            Dim addline = """Transponder: " & frequenz & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""Pall"",""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                            Dim addline = """Transponder: " & frequenz & """,""?src=" & src & "&freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&pol=" & polachse & CiPmt & """,""Pall"",""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                             If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                             If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
@@ -352,7 +352,7 @@ Partial Public Class Form_Main
                         If group = False Then
                             'Addline
                             If lastGroup = REQUEST Then
-                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
@@ -367,7 +367,7 @@ Partial Public Class Form_Main
 
                             If lastGroup <> REQUEST Or lastGroup Is Nothing Then
                                 'Addline
-                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
@@ -387,7 +387,7 @@ Partial Public Class Form_Main
                         If group = True Then
                             'Addline
                             If lastGroup = REQUEST Then GoTo 2
-                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""Pall"",""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&msys=" & origDVBS2 & "&sr=" & symrate & "&mtype=" & polachse & CiPmt & """,""Pall"",""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                             If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                             If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
@@ -408,7 +408,7 @@ Partial Public Class Form_Main
                         If group = False Then
                             'Addline
                             If lastGroup = REQUEST Then
-                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
@@ -423,7 +423,7 @@ Partial Public Class Form_Main
 
                             If lastGroup <> REQUEST Or lastGroup Is Nothing Then
                                 'Addline
-                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
@@ -443,7 +443,7 @@ Partial Public Class Form_Main
                         If group = True Then
                             'Addline
                             If lastGroup = REQUEST Then GoTo 2
-                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""Pall"",""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & CiPmt & """,""Pall"",""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                             If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                             If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")
@@ -462,7 +462,7 @@ Partial Public Class Form_Main
                         If group = False Then
                             'Addline
                             If lastGroup = REQUEST Then
-                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline = """" & lvii.SubItems(1).Text & """,""-"",""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline = OneColonBetweenPids(addline)
                                 If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
@@ -477,7 +477,7 @@ Partial Public Class Form_Main
 
                             If lastGroup <> REQUEST Or lastGroup Is Nothing Then
                                 'Addline
-                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & CASys & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                                Dim addline2 = """" & lvii.SubItems(1).Text & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & plp & CiPmt & """,""P" & puls & ":" & vpid & ":" & apid & ":" & tpid & ":" & pids & lang.Replace(",", ":") & """,""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                                 addline2 = OneColonBetweenPids(addline2)
                                 If addline2.Contains("::::::") Then addline2 = addline2.Replace("::::::", "")
@@ -497,7 +497,7 @@ Partial Public Class Form_Main
                         If group = True Then
                             'Addline
                             If lastGroup = REQUEST Then GoTo 2
-                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & CASys & CiPmt & """,""Pall"",""" & lanport & """,""" & addr & """," & port & "," & ttl & ",""" & lang2 & """"
+                            Dim addline = """Transponder: " & frequenz & """,""?freq=" & frequenz & "&bw=" & polachse & "&msys=" & origDVBS2 & "&plp=" & plp & CiPmt & """,""Pall"",""" & proto & """,""" & addr & """," & port & "," & ttl & ",""" & lanports & """"
 
                             If addline.Contains("::::::") Then addline = addline.Replace("::::::", "")
                             If addline.Contains(":::::") Then addline = addline.Replace(":::::", "")

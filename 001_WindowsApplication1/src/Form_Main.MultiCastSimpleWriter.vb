@@ -241,7 +241,7 @@ Partial Public Class Form_Main
 
         Dim sDVBFrequ As String
         Dim sDVBSrc As String
-        Dim sDVBFreq As String
+        Dim sDVBMsys As String
         Dim sDVBSR As String
 
         Dim sDVBTrans_PidYT As String
@@ -258,11 +258,11 @@ Partial Public Class Form_Main
 
         Dim sPrev As String = "" 'Combined Transponder strings
 
-        Dim sMsys As String
+        Dim sLanPorts As String
         Dim sTitle As String
         Dim sLastGroup As String 'Last written group
-        Dim s2 As String
-        Dim sPId As String
+        Dim sCiPmt As String
+        Dim sPlp As String
 
 
         ' Every data line below fills these four columns, each value quoted.
@@ -273,7 +273,7 @@ Partial Public Class Form_Main
             For Each LV3G As ListViewItem In ListView3.Groups(intGroups).Items 'Check if complete Group is 
 
                 sPrev = "" 'Combined Transponder strings
-                s2 = "" 'Combined Trans strings
+                sCiPmt = "" 'Combined Trans strings
                 sCI = Nothing 'Selected CI Port
                 ' This inner pass gives the same result for every row of the group. It collects
                 ' column 8 of each row that has a CI setting. sCI keeps the value of the last such
@@ -295,30 +295,30 @@ Partial Public Class Form_Main
                 End If
 
                 If sPrev = "" Then
-                    s2 = ""
+                    sCiPmt = ""
                 Else
-                    s2 = s2 + "&x_pmt=" & sPrev
+                    sCiPmt = sCiPmt + "&x_pmt=" & sPrev
                 End If
 
                 If sCI = "CI 1" Then
-                    s2 = s2 & "&x_ci=1"
+                    sCiPmt = sCiPmt & "&x_ci=1"
                 Else
                 End If
                 If sCI = "CI 2" Then
-                    s2 = s2 & "&x_ci=2"
+                    sCiPmt = sCiPmt & "&x_ci=2"
                 Else
                 End If
                 If sCI = "CI 3" Then
-                    s2 = s2 & "&x_ci=3"
+                    sCiPmt = sCiPmt & "&x_ci=3"
                 Else
                 End If
                 If sCI = "CI 4" Then
-                    s2 = s2 & "&x_ci=4"
+                    sCiPmt = sCiPmt & "&x_ci=4"
                 Else
                 End If
                 ' "FTA" and "Auto CI" add no x_ci part. Auto CI rows still contribute to x_pmt.
                 If sCI = "FTA" Then
-                    s2 = s2 & ""
+                    sCiPmt = sCiPmt & ""
                 Else
                 End If
 
@@ -338,13 +338,13 @@ Partial Public Class Form_Main
 
 
                 sDVBSrc = splits(0)
-                sDVBFreq = LV3G.SubItems(5).Text
+                sDVBMsys = LV3G.SubItems(5).Text
                 sDVBFrequ = LV3G.SubItems(3).Text
                 sDVBSR = LV3G.SubItems(6).Text
-                sPId = LV3G.SubItems(14).Text
+                sPlp = LV3G.SubItems(14).Text
 
                 sDVBTrans_PidYT = LV3G.SubItems(4).Text
-                If sDVBTrans_PidYT = "2" And sDVBFreq.Contains("dvbt") Then
+                If sDVBTrans_PidYT = "2" And sDVBMsys.Contains("dvbt") Then
                     sDVBTrans_PidYT = "8"
                 Else
                 End If
@@ -353,12 +353,12 @@ Partial Public Class Form_Main
                 ' None of the three mapped values ("8", "7", "5") equals a later input ("1" or
                 ' "3"), so these checks cannot chain. Contains("dvbt") also matches "dvbt2". For
                 ' dvbs and dvbc, column 4 is passed through unchanged as pol or mtype.
-                If sDVBTrans_PidYT = "1" And sDVBFreq.Contains("dvbt") Then
+                If sDVBTrans_PidYT = "1" And sDVBMsys.Contains("dvbt") Then
                     sDVBTrans_PidYT = "7"
                 Else
                 End If
 
-                If sDVBTrans_PidYT = "3" And sDVBFreq.Contains("dvbt") Then
+                If sDVBTrans_PidYT = "3" And sDVBMsys.Contains("dvbt") Then
                     sDVBTrans_PidYT = "5"
                 Else
                 End If
@@ -381,24 +381,24 @@ Partial Public Class Form_Main
                 ' commas do not break the CSV columns.
                 If sDVBTrans_CA = "N/A" Then sDVBTrans_CA = ""
 
-                sMsys = LV3G.SubItems(12).Text
+                sLanPorts = LV3G.SubItems(12).Text
                 ' "IGMP v3" leaves the LANPORTS column empty.
-                If sMsys = "IGMP v3" Then sMsys = ""
+                If sLanPorts = "IGMP v3" Then sLanPorts = ""
 
                 ' Every digit 1 to 5 found anywhere in column 12 becomes a LAN port. The ports are
                 ' always listed in ascending order, whatever the input order. For example, a value
                 ' holding 3 and 1 gives "L1:3".
-                If sMsys.Contains("1") Or sMsys.Contains("2") Or sMsys.Contains("3") Or sMsys.Contains("4") Or sMsys.Contains("5") Then 'Combine IGMP V2 Interfaces
+                If sLanPorts.Contains("1") Or sLanPorts.Contains("2") Or sLanPorts.Contains("3") Or sLanPorts.Contains("4") Or sLanPorts.Contains("5") Then 'Combine IGMP V2 Interfaces
                     Dim Iface As String
                     Iface = "L"
-                    If sMsys.Contains("1") Then Iface = Iface & "1:"
-                    If sMsys.Contains("2") Then Iface = Iface & "2:"
-                    If sMsys.Contains("3") Then Iface = Iface & "3:"
-                    If sMsys.Contains("4") Then Iface = Iface & "4:"
-                    If sMsys.Contains("5") Then Iface = Iface & "5:"
+                    If sLanPorts.Contains("1") Then Iface = Iface & "1:"
+                    If sLanPorts.Contains("2") Then Iface = Iface & "2:"
+                    If sLanPorts.Contains("3") Then Iface = Iface & "3:"
+                    If sLanPorts.Contains("4") Then Iface = Iface & "4:"
+                    If sLanPorts.Contains("5") Then Iface = Iface & "5:"
                     ' This drops the colon after the last port.
                     Iface = Iface.Remove(Iface.Length - 1, 1)
-                    sMsys = Iface
+                    sLanPorts = Iface
                 End If
 
                 ' The first matching case wins. dvbs is matched with Contains, so any msys holding
@@ -406,7 +406,7 @@ Partial Public Class Form_Main
                 ' msys writes no line.
                 Select Case True
 
-                    Case sDVBFreq.Contains("dvbs")
+                    Case sDVBMsys.Contains("dvbs")
 
                         If bCompleteTrans = False Then
 
@@ -415,7 +415,7 @@ Partial Public Class Form_Main
                             ' "-" line for the same row. Every row of a group after its first is
                             ' written with "-" as REQUEST and only its own PIDs.
                             If sLastGroup = sTitle Then
-                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
@@ -436,7 +436,7 @@ Partial Public Class Form_Main
                             ' block writes the group's full request and marks the group as
                             ' started.
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
-                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBMsys & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & sCiPmt & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
@@ -461,7 +461,7 @@ Partial Public Class Form_Main
                                 Exit For
                             Else
                             End If
-                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "Pall" & """" & "," & """" & sMsys & """")
+                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?src=" & sDVBSrc & "&freq=" & sDVBFrequ & "&msys=" & sDVBMsys & "&sr=" & sDVBSR & "&pol=" & sDVBTrans_PidYT & sCiPmt & """" & "," & """" & "Pall" & """" & "," & """" & sLanPorts & """")
                             If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                             If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                             If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -474,12 +474,12 @@ Partial Public Class Form_Main
                         End If
 
                     ' Cable requests use mtype instead of pol and carry no src.
-                    Case sDVBFreq = "dvbc"
+                    Case sDVBMsys = "dvbc"
 
                         If bCompleteTrans = False Then
 
                             If sLastGroup = sTitle Then
-                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
@@ -491,7 +491,7 @@ Partial Public Class Form_Main
                             End If
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
-                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBMsys & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & sCiPmt & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
@@ -514,7 +514,7 @@ Partial Public Class Form_Main
                             Else
                             End If
 
-                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBFreq & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & s2 & """" & "," & """" & "Pall" & """" & "," & """" & sMsys & """")
+                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&msys=" & sDVBMsys & "&sr=" & sDVBSR & "&mtype=" & sDVBTrans_PidYT & sCiPmt & """" & "," & """" & "Pall" & """" & "," & """" & sLanPorts & """")
                             If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                             If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                             If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -527,12 +527,12 @@ Partial Public Class Form_Main
                         End If
 
                     ' Terrestrial requests send column 4 as bw and carry no sr.
-                    Case sDVBFreq = "dvbt"
+                    Case sDVBMsys = "dvbt"
 
                         If bCompleteTrans = False Then
 
                             If sLastGroup = sTitle Then
-                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
@@ -544,7 +544,7 @@ Partial Public Class Form_Main
                             End If
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
-                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBMsys & sCiPmt & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
@@ -565,7 +565,7 @@ Partial Public Class Form_Main
                                 Exit For
                             Else
                             End If
-                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & s2 & """" & "," & """" & "Pall" & """" & "," & """" & sMsys & """")
+                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBMsys & sCiPmt & """" & "," & """" & "Pall" & """" & "," & """" & sLanPorts & """")
                             If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                             If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                             If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
@@ -578,12 +578,12 @@ Partial Public Class Form_Main
                         End If
 
                     ' dvbt2 adds plp, taken from column 14.
-                    Case sDVBFreq = "dvbt2"
+                    Case sDVBMsys = "dvbt2"
 
                         If bCompleteTrans = False Then
 
                             If sLastGroup = sTitle Then
-                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim strPrev As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "-" & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 strPrev = OneColonBetweenPids(strPrev)
                                 If strPrev.Contains("::::::") Then strPrev = strPrev.Replace("::::::", "")
                                 If strPrev.Contains(":::::") Then strPrev = strPrev.Replace(":::::", "")
@@ -595,7 +595,7 @@ Partial Public Class Form_Main
                             End If
 
                             If sLastGroup <> sTitle Or sLastGroup Is Nothing Then
-                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & "&plp=" & sPId & s2 & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sMsys & """")
+                                Dim sLog As String = ("""" & LV3G.SubItems(1).Text & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBMsys & "&plp=" & sPlp & sCiPmt & """" & "," & """" & "P" & sDVBTrans_PidVI & ":" & sDVBTrans_PidAU & ":" & sDVBTrans_TeHa & ":" & sDVBTrans_CINr & ":" & sDVBTrans_PidSX & sDVBTrans_CA.Replace(",", ":") & """" & "," & """" & sLanPorts & """")
                                 sLog = OneColonBetweenPids(sLog)
                                 If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                                 If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
@@ -617,7 +617,7 @@ Partial Public Class Form_Main
                                 Exit For
                             Else
                             End If
-                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBFreq & "&plp=" & sPId & s2 & """" & "," & """" & "Pall" & """" & "," & """" & sMsys & """")
+                            Dim sLog As String = ("""" & "Transponder: " & sDVBFrequ & """" & "," & """" & "?freq=" & sDVBFrequ & "&bw=" & sDVBTrans_PidYT & "&msys=" & sDVBMsys & "&plp=" & sPlp & sCiPmt & """" & "," & """" & "Pall" & """" & "," & """" & sLanPorts & """")
                             If sLog.Contains("::::::") Then sLog = sLog.Replace("::::::", "")
                             If sLog.Contains(":::::") Then sLog = sLog.Replace(":::::", "")
                             If sLog.Contains("::::") Then sLog = sLog.Replace("::::", "")
