@@ -15,7 +15,7 @@ Partial Public Class Form_Main
     Private Sub HinzufuegenMultiCastAllEinzeln()
         Dim TestTNR As String
         Dim TestCI2 As String = ""
-        Dim SelectCI As Boolean = False
+        Dim GroupExists As Boolean = False
         ' The transponder number comes from column 3 of whichever source list is visible. The
         ' checks below read ListView1.SelectedItems(0) in every case, so ListView1 needs a
         ' selection even when ListView2 is shown.
@@ -29,11 +29,11 @@ Partial Public Class Form_Main
         ' group is reused, so repeated adds of one transponder collect in one group.
         For Each itmG As ListViewGroup In ListView3.Groups
             If itmG.ToString = "Transponder " & TestTNR Then
-                SelectCI = True
+                GroupExists = True
                 Exit For
             End If
         Next
-        If SelectCI = False Then
+        If GroupExists = False Then
             ListView3.Groups.Add(New ListViewGroup("Transponder " & TestTNR, "Transponder " & TestTNR))
         End If
         ' Within the groups of this transponder, every encrypted row must carry the CI being

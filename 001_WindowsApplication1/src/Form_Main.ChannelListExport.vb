@@ -624,23 +624,23 @@ Partial Public Class Form_Main
             ' Check Listview for SingleCast
             '
 
-            Dim [Single] As Boolean
-            [Single] = False
+            Dim bAdvancedWriteMode As Boolean
+            bAdvancedWriteMode = False
 
             For Each listitems As ListViewItem In ListView3.Items
                 ' A row counts as default only if it has "RTP", "Auto", "6670" and "5" in columns
                 ' 18 to 21. The first row that differs in any of these selects the advanced
                 ' export.
                 If Not listitems.SubItems(18).Text = "RTP" Or Not listitems.SubItems(19).Text = "Auto" Or Not listitems.SubItems(20).Text = "6670" Or Not listitems.SubItems(21).Text = "5" Then
-                    [Single] = True
+                    bAdvancedWriteMode = True
                     Exit For
                 End If
             Next
 
             ' The simple export runs only when every row, or no row at all, has the default
             ' values.
-            If [Single] = False Then XSPFMultiCastSimple()
-            If [Single] = True Then XSPFMultiCastAdvanced()
+            If bAdvancedWriteMode = False Then XSPFMultiCastSimple()
+            If bAdvancedWriteMode = True Then XSPFMultiCastAdvanced()
 
         End If
 

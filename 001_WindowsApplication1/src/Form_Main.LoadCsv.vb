@@ -61,9 +61,9 @@ Partial Public Class Form_Main
 
         ' The file is decoded as Windows-1252, one byte per character, so umlauts in names come
         ' out as such.
-        Dim utf = Encoding.GetEncoding(1252)
+        Dim windows1252 = Encoding.GetEncoding(1252)
 
-        Dim sr As StreamReader = New StreamReader(PathtoCSV, utf)
+        Dim sr As StreamReader = New StreamReader(PathtoCSV, windows1252)
 
         Try
 
@@ -129,11 +129,11 @@ Partial Public Class Form_Main
                 ' Column 19 must be numeric. Its parity drives both the filters and the Ja/Nein
                 ' column: odd is "Ja", even is "Nein". CheckBox5 drops odd rows, CheckBox6 drops
                 ' even rows.
-                Dim trigger3 As Integer = Columns(19)
-                If CheckBox5.Checked = True And trigger3 Mod 2 <> 0 Then
+                Dim CAFlag As Integer = Columns(19)
+                If CheckBox5.Checked = True And CAFlag Mod 2 <> 0 Then
                     Continue Do
                 End If
-                If CheckBox6.Checked = True And trigger3 Mod 2 = 0 Then
+                If CheckBox6.Checked = True And CAFlag Mod 2 = 0 Then
                     Continue Do
                 End If
 

@@ -195,12 +195,12 @@ Partial Public Class Form_Main
 
                     ' Only the part of column 2 before the first "-" becomes src, with its spaces
                     ' removed. For example, "1 - Some Satellite" gives src=1.
-                    Dim SimpleOperator3 As String() = Split(ListView3.Items(k).SubItems(2).Text, "-", 2)
-                    SimpleOperator3(0) = SimpleOperator3(0).Replace(" ", "")
+                    Dim Source As String() = Split(ListView3.Items(k).SubItems(2).Text, "-", 2)
+                    Source(0) = Source(0).Replace(" ", "")
 
                     Try
 
-                        TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?src=" & SimpleOperator3(0) & "&freq=" & ListView3.Items(k).SubItems(3).Text & "&pol=" & ListView3.Items(k).SubItems(4).Text & "&msys=" & ListView3.Items(k).SubItems(5).Text & "&sr=" & ListView3.Items(k).SubItems(6).Text & "&pids=" & ListView3.Items(k).SubItems(7).Text
+                        TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?src=" & Source(0) & "&freq=" & ListView3.Items(k).SubItems(3).Text & "&pol=" & ListView3.Items(k).SubItems(4).Text & "&msys=" & ListView3.Items(k).SubItems(5).Text & "&sr=" & ListView3.Items(k).SubItems(6).Text & "&pids=" & ListView3.Items(k).SubItems(7).Text
 
                         If Not ListView3.Items(k).SubItems(8).Text = "N/A" Then
                             TextBox1.Text = TextBox1.Text & "," & ListView3.Items(k).SubItems(8).Text

@@ -140,13 +140,13 @@ Partial Public Class Form_Main
 
             ' If the name dialog is cancelled, the mode stays on with no new entry and
             ' LastComboEntry unchanged.
-            If dialog7.ShowDialog() = DialogResult.OK Then
-                ComboBox4.Items.Add(dialog7.TextBox1.Text)
-                LastComboEntry = dialog7.TextBox1.Text
+            If Dialog7.ShowDialog() = DialogResult.OK Then
+                ComboBox4.Items.Add(Dialog7.TextBox1.Text)
+                LastComboEntry = Dialog7.TextBox1.Text
                 ' Setting ComboBox4.Text can raise SelectedIndexChanged. ComboStart makes that
                 ' handler skip one call, so the freshly cleared list is not saved and reloaded.
                 ComboStart = True
-                ComboBox4.Text = dialog7.TextBox1.Text
+                ComboBox4.Text = Dialog7.TextBox1.Text
             End If
 
         End If

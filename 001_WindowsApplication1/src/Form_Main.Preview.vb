@@ -20,7 +20,7 @@ Partial Public Class Form_Main
     ''' and 12 the plp.
     ''' </summary>
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
-        Dim txtTunerOptions As String = "", audiopid As String
+        Dim txtTunerOptions As String = "", bw As String
         LastListFocus = "L1"
         ' Tuner options apply only while Label21 is visible. Otherwise the address carries no fe
         ' parameter.
@@ -112,11 +112,11 @@ Partial Public Class Form_Main
 
             If Listview1.SelectedItems(0).SubItems(5).Text = "dvbt" Then
                 ' Maps the bandwidth code to the bw value: 1 gives 7, 2 gives 8, 3 gives 5. Any
-                ' other code leaves audiopid unset, and it concatenates as an empty bw value.
-                If Listview1.SelectedItems(0).SubItems(4).Text = "2" Then audiopid = "8"
-                If Listview1.SelectedItems(0).SubItems(4).Text = "1" Then audiopid = "7"
-                If Listview1.SelectedItems(0).SubItems(4).Text = "3" Then audiopid = "5"
-                TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & Listview1.SelectedItems(0).SubItems(3).Text & txtTunerOptions & "&bw=" & audiopid & "&msys=dvbt" & "&pids=" & Listview1.SelectedItems(0).SubItems(7).Text
+                ' other code leaves bw unset, and it concatenates as an empty bw value.
+                If Listview1.SelectedItems(0).SubItems(4).Text = "2" Then bw = "8"
+                If Listview1.SelectedItems(0).SubItems(4).Text = "1" Then bw = "7"
+                If Listview1.SelectedItems(0).SubItems(4).Text = "3" Then bw = "5"
+                TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & Listview1.SelectedItems(0).SubItems(3).Text & txtTunerOptions & "&bw=" & bw & "&msys=dvbt" & "&pids=" & Listview1.SelectedItems(0).SubItems(7).Text
                 If Listview1.SelectedItems(0).SubItems(8).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(8).Text
                 If Listview1.SelectedItems(0).SubItems(9).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(9).Text
                 If Listview1.SelectedItems(0).SubItems(10).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(10).Text
@@ -142,11 +142,11 @@ Partial Public Class Form_Main
             End If
          
             If Listview1.SelectedItems(0).SubItems(5).Text = "dvbt2" Then
-                If Listview1.SelectedItems(0).SubItems(4).Text = "2" Then audiopid = "8"
-                If Listview1.SelectedItems(0).SubItems(4).Text = "1" Then audiopid = "7"
-                If Listview1.SelectedItems(0).SubItems(4).Text = "3" Then audiopid = "5"
+                If Listview1.SelectedItems(0).SubItems(4).Text = "2" Then bw = "8"
+                If Listview1.SelectedItems(0).SubItems(4).Text = "1" Then bw = "7"
+                If Listview1.SelectedItems(0).SubItems(4).Text = "3" Then bw = "5"
                 ' Same as dvbt, with the plp from sub-item 12 placed before the pids.
-                TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & Listview1.SelectedItems(0).SubItems(3).Text & txtTunerOptions & "&bw=" & audiopid & "&msys=dvbt2" & "&plp=" & Listview1.SelectedItems(0).SubItems(12).Text & "&pids=" & Listview1.SelectedItems(0).SubItems(7).Text
+                TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & Listview1.SelectedItems(0).SubItems(3).Text & txtTunerOptions & "&bw=" & bw & "&msys=dvbt2" & "&plp=" & Listview1.SelectedItems(0).SubItems(12).Text & "&pids=" & Listview1.SelectedItems(0).SubItems(7).Text
                 If Listview1.SelectedItems(0).SubItems(8).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(8).Text
                 If Listview1.SelectedItems(0).SubItems(9).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(9).Text
                 If Listview1.SelectedItems(0).SubItems(10).Text <> "N/A" Then TextBox1.Text &= "," & Listview1.SelectedItems(0).SubItems(10).Text

@@ -85,27 +85,27 @@ Partial Public Class Form_Main
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             AllListClear()
             Dim minit As Integer = 0
-            Dim oldoutpath As Integer = 0
+            Dim layoutVersion As Integer = 0
             Dim csvReader2 As New StreamReader(OpenFileDialog1.FileName)
             Dim strArr(5) As [String]
             strArr(0) = "N/A"
             Do
                 strArr = csvReader2.ReadLine.Split(","c)
                 minit += 1
-                If minit = 24 And strArr(0).StartsWith("True") Then oldoutpath = 1040 : csvReader2.Close() : Exit Do
-                If minit = 24 And strArr(0).StartsWith("False") Then oldoutpath = 1040 : csvReader2.Close() : Exit Do
-                If minit = 25 And strArr(0).StartsWith("True") Then oldoutpath = 1150 : csvReader2.Close() : Exit Do
-                If minit = 25 And strArr(0).StartsWith("False") Then oldoutpath = 1150 : csvReader2.Close() : Exit Do
-                If minit = 27 And strArr(0).StartsWith("True") Then oldoutpath = 1180 : csvReader2.Close() : Exit Do
+                If minit = 24 And strArr(0).StartsWith("True") Then layoutVersion = 1040 : csvReader2.Close() : Exit Do
+                If minit = 24 And strArr(0).StartsWith("False") Then layoutVersion = 1040 : csvReader2.Close() : Exit Do
+                If minit = 25 And strArr(0).StartsWith("True") Then layoutVersion = 1150 : csvReader2.Close() : Exit Do
+                If minit = 25 And strArr(0).StartsWith("False") Then layoutVersion = 1150 : csvReader2.Close() : Exit Do
+                If minit = 27 And strArr(0).StartsWith("True") Then layoutVersion = 1180 : csvReader2.Close() : Exit Do
             Loop Until minit = 27 Or csvReader2.Peek() < 0
-            If oldoutpath = 0 Then oldoutpath = 1180 : csvReader2.Close()
+            If layoutVersion = 0 Then layoutVersion = 1180 : csvReader2.Close()
             strArr(0) = "N/A"
 
 
             Dim a As String
             Dim IsPause As Boolean
             Dim csvReader3 As New StreamReader(OpenFileDialog1.FileName)
-            Select Case oldoutpath
+            Select Case layoutVersion
                 Case 1040
                     Try
                         Do While csvReader3.Peek() >= 0

@@ -373,7 +373,7 @@ Partial Public Class Form_Main
             Try
 
                 Dim Arp As Process
-                Dim sMyProgram As String
+                Dim ArpOutput As String
 
                 Arp = New Process
                 With Arp
@@ -387,11 +387,11 @@ Partial Public Class Form_Main
                 End With
 
                 Arp.Start()
-                sMyProgram = Arp.StandardOutput.ReadToEnd
+                ArpOutput = Arp.StandardOutput.ReadToEnd
                 Arp.WaitForExit()
 
                 Dim ArpWriter As New System.IO.StreamWriter((Application.StartupPath & "\IPAddress"))
-                ArpWriter.Write(sMyProgram)
+                ArpWriter.Write(ArpOutput)
                 ArpWriter.Flush()
                 ArpWriter.Close()
 

@@ -11,37 +11,37 @@ Partial Public Class Form_Main
     Private Sub ListView2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView2.SelectedIndexChanged
         LastListFocus = "L2"
         Dim bandwidth As String
-        Dim _strg As String = ""
+        Dim txtTunerOptions As String = ""
 
         ' A tuner is chosen only while Label21 is visible. Each later checked tuner overwrites the
         ' earlier one, TunerAuto clears it, and with none checked no &fe is sent.
         If Label21.Visible = True Then
             If Tuner1.Checked = True Then
-                _strg = "&fe=1"
+                txtTunerOptions = "&fe=1"
             End If
             If Tuner2.Checked = True Then
-                _strg = "&fe=2"
+                txtTunerOptions = "&fe=2"
             End If
             If Tuner3.Checked = True Then
-                _strg = "&fe=3"
+                txtTunerOptions = "&fe=3"
             End If
             If Tuner4.Checked = True Then
-                _strg = "&fe=4"
+                txtTunerOptions = "&fe=4"
             End If
             If Tuner5.Checked = True Then
-                _strg = "&fe=5"
+                txtTunerOptions = "&fe=5"
             End If
             If Tuner6.Checked = True Then
-                _strg = "&fe=6"
+                txtTunerOptions = "&fe=6"
             End If
             If Tuner7.Checked = True Then
-                _strg = "&fe=7"
+                txtTunerOptions = "&fe=7"
             End If
             If Tuner8.Checked = True Then
-                _strg = "&fe=8"
+                txtTunerOptions = "&fe=8"
             End If
             If TunerAuto.Checked = True Then
-                _strg = ""
+                txtTunerOptions = ""
             End If
         End If
 
@@ -95,7 +95,7 @@ Partial Public Class Form_Main
 
                 ' For cable rows column 4 goes to mtype as it is.
                 TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & _
-                        ListView2.SelectedItems(0).SubItems(3).Text & _strg & _
+                        ListView2.SelectedItems(0).SubItems(3).Text & txtTunerOptions & _
                         "&msys=dvbc" & _
                         "&sr=" & ListView2.SelectedItems(0).SubItems(6).Text & _
                         "&mtype=" & ListView2.SelectedItems(0).SubItems(4).Text & _
@@ -202,7 +202,7 @@ Partial Public Class Form_Main
                 End If
 
                 TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & _
-                        ListView2.SelectedItems(0).SubItems(3).Text & _strg & _
+                        ListView2.SelectedItems(0).SubItems(3).Text & txtTunerOptions & _
                         "&bw=" & bandwidth & _
                         "&msys=dvbt" & _
                         "&pids=" & ListView2.SelectedItems(0).SubItems(7).Text
@@ -298,7 +298,7 @@ Partial Public Class Form_Main
 
                 ' DVB-T2 differs from DVB-T only by the &plp value from column 12.
                 TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?freq=" & _
-                        ListView2.SelectedItems(0).SubItems(3).Text & _strg & _
+                        ListView2.SelectedItems(0).SubItems(3).Text & txtTunerOptions & _
                         "&bw=" & bandwidth & _
                         "&msys=dvbt2" & _
                         "&plp=" & ListView2.SelectedItems(0).SubItems(12).Text & _
@@ -392,7 +392,7 @@ Partial Public Class Form_Main
                 ' For satellite rows column 4 is the polarisation, not a bandwidth code. The tuner
                 ' part follows src here instead of freq.
                 TextBox1.Text = "rtsp://@" & TextBox2.Text & "/?src=" & _
-                        SrcStrg(0) & _strg & _
+                        SrcStrg(0) & txtTunerOptions & _
                         "&freq=" & ListView2.SelectedItems(0).SubItems(3).Text & _
                         "&pol=" & ListView2.SelectedItems(0).SubItems(4).Text & _
                         "&msys=" & ListView2.SelectedItems(0).SubItems(5).Text & _

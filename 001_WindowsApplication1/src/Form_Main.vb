@@ -61,11 +61,11 @@ Partial Public Class Form_Main
             LastOpenDocument4ToolStripMenuItem.Visible = True
         End If
         'DEL the old TMP Files
-        Dim ts4 As String()
-        Dim tssplit4 As String
-        ts4 = Directory.GetFiles(System.Windows.Forms.Application.StartupPath & "\tmp\")
-        For Each tssplit4 In ts4
-            File.Delete(tssplit4)
+        Dim tmpFiles As String()
+        Dim tmpFile As String
+        tmpFiles = Directory.GetFiles(System.Windows.Forms.Application.StartupPath & "\tmp\")
+        For Each tmpFile In tmpFiles
+            File.Delete(tmpFile)
         Next
         If My.Settings.language <> "English" And My.Settings.language <> "Deutsch" Then
             My.Settings.language = "Deutsch"
