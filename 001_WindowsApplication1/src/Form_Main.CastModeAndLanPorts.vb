@@ -769,13 +769,9 @@ Partial Public Class Form_Main
 
             End If
 
-            Dim x As Boolean
-
-            x = True
-
             ' Select Case True runs only the first case whose condition is True, so the order of
             ' the cases matters.
-            Select Case x
+            Select Case True
 
                 ' "IGMP v3" must be tested before the Contains cases. It contains the digit 3, so
                 ' clicking port 3 would otherwise strip it to "IGMP v" instead of replacing it

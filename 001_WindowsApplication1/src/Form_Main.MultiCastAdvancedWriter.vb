@@ -75,7 +75,7 @@ Partial Public Class Form_Main
             ' without writing.
             Path = SaveFileDialog1.FileName
 
-            If result <> 1 Then Exit Sub
+            If result <> Windows.Forms.DialogResult.OK Then Exit Sub
         End If
 
         ' Opened only after every check has passed, so an early exit leaves no file created or
@@ -247,34 +247,28 @@ Partial Public Class Form_Main
                 ' joined by colons. They always come out ascending and without duplicates, so "3,
                 ' 1" becomes "L1:3".
                 If lanports.Contains("1") Or lanports.Contains("2") Or lanports.Contains("3") Or lanports.Contains("4") Or lanports.Contains("5") Then
-                    Dim temp As String
                     Dim Temp2 As String
 
                     Temp2 = "L"
 
                     If lanports.Contains("1") = True Then
-                        temp = "1:"
-                        Temp2 = Temp2 & temp
+                        Temp2 = Temp2 & "1:"
                     End If
 
                     If lanports.Contains("2") = True Then
-                        temp = "2:"
-                        Temp2 = Temp2 & temp
+                        Temp2 = Temp2 & "2:"
                     End If
 
                     If lanports.Contains("3") = True Then
-                        temp = "3:"
-                        Temp2 = Temp2 & temp
+                        Temp2 = Temp2 & "3:"
                     End If
 
                     If lanports.Contains("4") = True Then
-                        temp = "4:"
-                        Temp2 = Temp2 & temp
+                        Temp2 = Temp2 & "4:"
                     End If
 
                     If lanports.Contains("5") = True Then
-                        temp = "5:"
-                        Temp2 = Temp2 & temp
+                        Temp2 = Temp2 & "5:"
                     End If
 
                     Temp2 = Temp2.Remove(Temp2.Length - 1, 1)

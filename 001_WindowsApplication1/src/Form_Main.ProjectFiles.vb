@@ -87,7 +87,7 @@ Partial Public Class Form_Main
             Dim minit As Integer = 0
             Dim layoutVersion As Integer = 0
             Dim csvReader2 As New StreamReader(OpenFileDialog1.FileName)
-            Dim strArr(5) As [String]
+            Dim strArr(5) As String
             strArr(0) = "N/A"
             Do
                 strArr = csvReader2.ReadLine.Split(","c)

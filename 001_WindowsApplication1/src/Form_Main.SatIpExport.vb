@@ -62,8 +62,7 @@ Partial Public Class Form_Main
                         MsgBox("No Datas was entered !", MsgBoxStyle.Information, "No Datas...")
                     End If
                 Else
-                    Dim sfd As SaveFileDialog = SaveFileDialog1
-                    With sfd
+                    With SaveFileDialog1
                         .Filter = "m3u Datei (*.m3u)|*.m3u|m3u8 Datei (*.m3u8)|*.m3u8|Alle Dateien (*.*)|*.*"
                         .Title = "M3U PlayList (Wiedergabeliste) speichern..."
                         .FileName = "satip.m3u"
