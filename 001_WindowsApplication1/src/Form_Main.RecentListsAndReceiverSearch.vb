@@ -160,7 +160,7 @@ Partial Public Class Form_Main
 
                 ' Fields are split on plain commas and keep their quotes, so field 2 looks like
                 ' "dvbs2" with the quote characters included.
-                Dim splitter() As String = sReader.ReadLine.Split(New [Char]() {","c})
+                Dim splitter() As String = sReader.ReadLine.Split(New Char() {","c})
 
 
                 ' Contains("dvbs") covers both dvbs and dvbs2. Any other modulation gets bandwidth
