@@ -53,7 +53,7 @@ Public Class Download
         Dim oResponse As HttpWebResponse
         strFolder = Destination & "\"
 
-        Dim bufByte() As Byte = New [Byte](1024) {}
+        Dim bufByte() As Byte = New Byte(1024) {}
         Dim intLenght, intOffset As Integer
         Dim intDownloadet As Integer
 
@@ -149,7 +149,7 @@ Public Class Download
         Dim outFile As FileStream
         Dim writer As BinaryWriter
         Dim oResponse As HttpWebResponse
-        Dim bufByte() As Byte = New [Byte](1024) {}
+        Dim bufByte() As Byte = New Byte(1024) {}
         Dim intOffset, intLenght As Integer
         Dim intDownloadet As Integer
 
