@@ -131,13 +131,10 @@ Public Class Download
                 DownloadStatus.Label4.Text = DownloadElement
                 DownloadItem(strURL & "/" & DownloadElement, DownloadElement, Destination)
             Loop
-        Catch
+        Finally
             DownloadStatus.Hide()
             readerFileList.Close()
-            Throw
         End Try
-        DownloadStatus.Hide()
-        readerFileList.Close()
         If KillFileList = True Then
             IO.File.Delete(Destination & "\filelist.ddc")
         End If
